@@ -1,0 +1,54 @@
+Partial Class transpPrivewForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents crobPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents resizingTrackBar As System.Windows.Forms.TrackBar
+    Friend WithEvents btnRotate As System.Windows.Forms.Button
+    Friend WithEvents crobPictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnRotateSign As System.Windows.Forms.Button
+    Friend WithEvents pnlAckNo As System.Windows.Forms.Panel
+    Friend WithEvents btnOK As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents txtSBarCode As System.Windows.Forms.TextBox
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents txtHex As System.Windows.Forms.TextBox
+    Friend WithEvents btnNextPdf As System.Windows.Forms.Button
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents PreviewSignPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents PreviewPhotoPictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbResizeCrop As System.Windows.Forms.RadioButton
+    Friend WithEvents rbFixedCrop As System.Windows.Forms.RadioButton
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents cropCancelBtn1 As System.Windows.Forms.Button
+    Friend WithEvents btnCropSign As System.Windows.Forms.Button
+    Friend WithEvents btnCropPhoto As System.Windows.Forms.Button
+    Friend WithEvents btnBulkCrop As System.Windows.Forms.Button
+    Friend WithEvents cropSaveBtn As System.Windows.Forms.Button
+    Friend WithEvents btnBrowseFile As System.Windows.Forms.Button
+    Friend WithEvents pnlForButtons As System.Windows.Forms.Panel
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtBatch As System.Windows.Forms.TextBox
+    Friend WithEvents txtAckNo As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents btnPreviousPdf As System.Windows.Forms.Button
+    Friend WithEvents btnRejectFile As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents lblPage As System.Windows.Forms.Label
+    Friend WithEvents lblOf As System.Windows.Forms.Label
+    Friend WithEvents lblPdfPageCount As System.Windows.Forms.Label
+    Friend WithEvents lblPdfPageCounts As System.Windows.Forms.Label
+    Friend WithEvents pnlStatistics As System.Windows.Forms.Panel
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents gLblFilesRejected As System.Windows.Forms.Label
+End Class
