@@ -37,32 +37,32 @@ Public Class ClsAdobeConversion
         ' case, but "pdf" alone takes the JPEG branch.
         If (UCase(Path.GetExtension(Extension)) = UCase(".PDF")) Then
             ' For a source ending in .pdf this targets the source's own path.
-            jsObject.SaveAs(strDirPath & "\" & strOutputPdfa & ".pdf", "com.callas.preflight.pdfa")
+            jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & ".pdf", "com.callas.preflight.pdfa")
         Else
             If (AcroPDDoc.GetNumPages = 1) Then
-                jsObject.SaveAs(strDirPath & "\" & strOutputPdfa & ".jpg", "com.adobe.acrobat.jpeg")
-                strSavedImageName = strDirPath & "\" & strOutputPdfa & ".jpg"
+                jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & ".jpg", "com.adobe.acrobat.jpeg")
+                strSavedImageName = strDirPath & "/" & strOutputPdfa & ".jpg"
             ElseIf (AcroPDDoc.GetNumPages > 1) Then
-                jsObject.SaveAs(strDirPath & "\" & strOutputPdfa & ".jpg", "com.adobe.acrobat.jpeg")
+                jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & ".jpg", "com.adobe.acrobat.jpeg")
                 ' With several pages the returned path carries the _Page_01 suffix, naming the
                 ' first page's image.
-                strSavedImageName = strDirPath & "\" & strOutputPdfa & "_Page_01.jpg"
+                strSavedImageName = strDirPath & "/" & strOutputPdfa & "_Page_01.jpg"
             End If
         End If
         AcroPDDoc.Close()
 
         AcroApp.CloseAllDocs()
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(jsObject)
+        If Marshal.IsComObject(jsObject) Then Marshal.ReleaseComObject(jsObject)
         jsObject = Nothing
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(AcroApp)
+        If Marshal.IsComObject(AcroApp) Then Marshal.ReleaseComObject(AcroApp)
         AcroApp = Nothing
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(AcroPDDoc)
+        If Marshal.IsComObject(AcroPDDoc) Then Marshal.ReleaseComObject(AcroPDDoc)
         AcroPDDoc = Nothing
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(AcroAVDoc)
+        If Marshal.IsComObject(AcroAVDoc) Then Marshal.ReleaseComObject(AcroAVDoc)
         AcroAVDoc = Nothing
 
         ' Nothing after the PDF/A branch or for a zero-page document.
@@ -83,7 +83,7 @@ Public Class ClsAdobeConversion
         strDirPath = Path.GetDirectoryName(filename)
         strOutputPdfa = Path.GetFileNameWithoutExtension(filename)
         ' Output goes to the application folder, not beside the source image.
-        AcroPDDoc.Save(37, Application.StartupPath & "\" & strOutputPdfa & ".pdf")
+        AcroPDDoc.Save(37, Application.StartupPath & "/" & strOutputPdfa & ".pdf")
 
         AcroPDDoc.Close()
         AcroAVDoc.Close(-1)

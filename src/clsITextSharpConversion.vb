@@ -97,11 +97,11 @@ Public Class clsITextSharpConversion
             doc.Close()
 
             ' The passed destination is replaced. Output always goes beside the source with a .pdf
-            ' extension, for example "C:\s\a.jpg" becomes "C:\s\a.pdf".
+            ' extension, for example "/s/a.jpg" becomes "/s/a.pdf".
             dstFilename = System.IO.Path.GetFileNameWithoutExtension(srcFilename)
 
             ' This runs after doc.Close, so the stream holds the complete PDF.
-            File.WriteAllBytes(System.IO.Path.GetDirectoryName(srcFilename) & "\" & dstFilename & ".pdf", ms.ToArray())
+            File.WriteAllBytes(System.IO.Path.GetDirectoryName(srcFilename) & "/" & dstFilename & ".pdf", ms.ToArray())
 
         End Using
 
@@ -112,7 +112,7 @@ Public Class clsITextSharpConversion
         Dim objFSO As Scripting.FileSystemObject
         ' Named by acknowledgement number. FileMode.Create overwrites an earlier form with the
         ' same number.
-        Dim strOutputFilePath As String = ModSC.g_strScanCropPath(0) & "\ACCEPTED_FORMS\" & "Form_" & ModSC.g_ScannerAcknowlegementNo & ".pdf"
+        Dim strOutputFilePath As String = ModSC.g_strScanCropPath(0) & "/ACCEPTED_FORMS/" & "Form_" & ModSC.g_ScannerAcknowlegementNo & ".pdf"
         Dim pdfWriter As PdfWriter = PdfWriter.GetInstance(document1, New FileStream(strOutputFilePath, FileMode.Create))
 
         document1.Open()
@@ -163,10 +163,10 @@ Public Class clsITextSharpConversion
 
             prefaceDict.Put(PdfName.OUTPUTCONDITION, New PdfString("sRGB IEC61966-2.1"))
             prefaceDict.Put(PdfName.INFO, New PdfString("sRGB IEC61966-2.1"))
-            ' GTS_PDFA1 marks this output intent as the one for PDF/A-1.
-            prefaceDict.Put(PdfName.S, PdfName.GTS_PDFA1)
+            ' GtsPdfa1 marks this output intent as the one for PDF/A-1.
+            prefaceDict.Put(PdfName.S, PdfName.GtsPdfa1)
 
-            Dim prefaceICCProfile As ICC_Profile = ICC_Profile.GetInstance(fis)
+            Dim prefaceICCProfile As IccProfile = IccProfile.GetInstance(fis)
             Dim prefaceICCStream As PdfICCBased = New PdfICCBased(prefaceICCProfile)
 
             prefaceICCStream.Remove(PdfName.ALTERNATE)
@@ -235,7 +235,7 @@ Public Class clsITextSharpConversion
                 Dim filename As String = System.IO.Path.GetFileName(str1)
 
 
-                My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS\" & filename, True)
+                My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS/" & filename, True)
 
                 MessageBox.Show("This File is Rejected : " + sourcePdf + vbNewLine + vbNewLine + "File cannot be Converted to a Valid Image File", "Alert...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 intsucess = 0
@@ -289,7 +289,7 @@ Public Class clsITextSharpConversion
                                     Dim str1 As String = sourcePdf
                                     Dim filename As String = System.IO.Path.GetFileName(str1)
 
-                                    My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS\" & filename, True)
+                                    My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS/" & filename, True)
 
                                     MessageBox.Show("This File is Rejected : " + str1 + vbNewLine + vbNewLine + "File cannot be Converted to a Valid Image File", "Alert...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                     intsucess = 0
@@ -297,13 +297,13 @@ Public Class clsITextSharpConversion
                                     Return ""
                                 End Try
 
-                                Dim chk As Boolean = My.Computer.FileSystem.FileExists(ModSC.g_strScanCropPath(0) & "\PANFORMS\" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".JPG")
+                                Dim chk As Boolean = My.Computer.FileSystem.FileExists(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg")
 
                                 If chk = False Then
-                                    myImage.Save(ModSC.g_strScanCropPath(0) & "\PANFORMS\" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".JPG")
+                                    myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg")
                                 Else
                                     g_JPGCreationCounter = g_JPGCreationCounter + 1
-                                    myImage.Save(ModSC.g_strScanCropPath(0) & "\PANFORMS\" & Path.GetFileNameWithoutExtension(sourcePdf) & "_" & g_JPGCreationCounter & ".JPG")
+                                    myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_" & g_JPGCreationCounter & ".Jpg")
 
                                     obj = Nothing
                                     bytes = Nothing
@@ -338,7 +338,7 @@ Public Class clsITextSharpConversion
         End Try
 
         ' Always the _1 path, even when no image was extracted.
-        Return ModSC.g_strScanCropPath(0) & "\PANFORMS\" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".JPG"
+        Return ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg"
 
     End Function
     Public Function ConvertPDFtoImages(ByVal PDFSourcePath As String, ByRef btnNxt As System.Windows.Forms.Button, ByRef PicBox1 As PictureBox, ByRef PicBox2 As PictureBox, ByRef intsucess As Int32, ByVal intImageDPI As Int32) As String
@@ -405,7 +405,7 @@ Public Class clsITextSharpConversion
                             Dim str1 As String = PDFSourcePath
                             Dim filename As String = System.IO.Path.GetFileName(str1)
 
-                            My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS\" & filename, True)
+                            My.Computer.FileSystem.CopyFile(str1, ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS/" & filename, True)
 
                             MessageBox.Show("This File is Rejected " + str1 + vbNewLine + vbNewLine + "Image is either Black and White OR DPI is less than 200", "Alert...", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Exit Function
@@ -437,7 +437,7 @@ Public Class clsITextSharpConversion
             Dim strInputFilePath As String = scrFileName
             ' FileMode.Create overwrites an existing form, and FileShare.None blocks other access
             ' while the file is written.
-            Dim strOutputFilePath As String = Path.Combine(ModSC.g_strScanCropPath(0) & "\SCANNED_PDF", "Form_" & ModSC.g_ScannerAcknowlegementNo & ".Pdf")
+            Dim strOutputFilePath As String = Path.Combine(ModSC.g_strScanCropPath(0) & "/SCANNED_PDF", "Form_" & ModSC.g_ScannerAcknowlegementNo & ".Pdf")
 
             Using fs As New FileStream(strOutputFilePath, FileMode.Create, FileAccess.Write, FileShare.[None])
                 Using doc As New Document()
@@ -445,7 +445,7 @@ Public Class clsITextSharpConversion
                     ' PdfSmartCopy writes identical resources shared by several pages only once.
                     Using copy As New PdfSmartCopy(doc, fs)
                         ' PDF/A-1 is based on PDF 1.4.
-                        copy.SetPdfVersion(PdfWriter.PDF_VERSION_1_4)
+                        copy.SetPdfVersion(PdfWriter.PdfVersion14)
                         copy.PDFXConformance = PdfWriter.PDFA1B
                         doc.Open()
 
@@ -454,10 +454,10 @@ Public Class clsITextSharpConversion
 
                         prefaceDict.Put(PdfName.OUTPUTCONDITIONIDENTIFIER, New iTextSharp.text.pdf.PdfString("sRGB IEC61966-2.1"))
                         prefaceDict.Put(PdfName.INFO, New iTextSharp.text.pdf.PdfString("sRGB IEC61966-2.1"))
-                        prefaceDict.Put(PdfName.S, PdfName.GTS_PDFA1)
+                        prefaceDict.Put(PdfName.S, PdfName.GtsPdfa1)
                         ' The profile must be in the application folder. If it is missing, the
                         ' exception is discarded below and the output file is left as created.
-                        Dim prefaceICCProfile As ICC_Profile = ICC_Profile.GetInstance(Application.StartupPath & "\AdobeRGB1998.icc")
+                        Dim prefaceICCProfile As IccProfile = IccProfile.GetInstance(Application.StartupPath & "/AdobeRGB1998.icc")
                         Dim prefaceICCStream As New PdfICCBased(prefaceICCProfile)
 
                         prefaceICCStream.Remove(PdfName.ALTERNATE)
@@ -517,7 +517,7 @@ Public Class clsITextSharpConversion
 
         strFileName1 = Path.GetFileNameWithoutExtension(strFileName)
         ' Saved as JPEG in the scan folder root, so "a.png" becomes "BW_a.Jpg".
-        newBitmap.Save(ModSC.g_strScanCropPath(0) & "\BW_" & strFileName1 & ".Jpg", ImageFormat.Jpeg)
+        newBitmap.Save(ModSC.g_strScanCropPath(0) & "/BW_" & strFileName1 & ".Jpg", ImageFormat.Jpeg)
 
 
         newBitmap.Dispose()

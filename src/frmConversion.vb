@@ -31,17 +31,17 @@ Public Class frmConversion
 
         Dim fname = Path.GetFileName(txtPath.Text)
 
-        If (File.Exists(Application.StartupPath + "\" + fname)) Then
-            My.Computer.FileSystem.DeleteFile(Application.StartupPath + "\" + fname, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
+        If (File.Exists(Application.StartupPath + "/" + fname)) Then
+            FileIO.FileSystem.DeleteFile(Application.StartupPath + "/" + fname, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, _
                                               Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         End If
 
-        Dim newFile As New FileStream(Application.StartupPath + "\" + fname, FileMode.Create)
+        Dim newFile As New FileStream(Application.StartupPath + "/" + fname, FileMode.Create)
         newFile.Write(byteArray, 0, byteArray.Length)
         newFile.Close()
         Console.WriteLine("Successful")
         Try
-            picBox.Image = Image.FromFile(Application.StartupPath + "\" + fname)
+            picBox.Image = Image.FromFile(Application.StartupPath + "/" + fname)
         Catch ex As Exception
             MessageBox.Show("Image is Tampered", "Alert", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             picBox.Image = Nothing

@@ -432,13 +432,13 @@ one:
         files = Nothing
         ' JPEG files are deleted only when a PDF for the same acknowledgement number exists; with
         ' an empty number both patterns match every PDF and JPEG in the folder.
-        files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.Pdf")
+        files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Pdf")
         If files.Length > 0 Then
             files = Nothing
-            files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
+            files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             For j As Integer = 0 To files.Length - 1
                 ' Files are deleted permanently and do not go to the recycle bin.
-                My.Computer.FileSystem.DeleteFile(files(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(files(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
             Next
         End If
 

@@ -53,32 +53,32 @@ Partial Public Class transpPrivewForm
         Call GetBatchNumber()
 
         ' Folders are made per batch under the first scan path. For example, batch B01 gives
-        ' <root>\B01\B01_PHOTO and <root>\B01\B01_SIG. Existing folders are kept.
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO")
+        ' <root>/B01/B01_PHOTO and <root>/B01/B01_SIG. Existing folders are kept.
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO")
         End If
 
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG")
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG")
         End If
 
 
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\REJECTED_FORMS") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\REJECTED_FORMS")
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/REJECTED_FORMS") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/REJECTED_FORMS")
         End If
 
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\ACCEPTED_FORMS") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\ACCEPTED_FORMS")
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/ACCEPTED_FORMS") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/ACCEPTED_FORMS")
         End If
 
 
         ' g_strScanCropPath(1) must contain a colon, because cSubDirectory(1), the text after the
-        ' first colon, is passed to every CheckFileProperties call. For example, "D:\Scans" yields
-        ' "\Scans".
+        ' first colon, is passed to every CheckFileProperties call. For example, "DPI:300" yields
+        ' "300".
         cSubDirectory = Split(g_strScanCropPath(1), ":")
 
         openDlg.Filter = "JPEG Files (*.jpg)|*.jpg|Portable Network Graphics (*.png)| *.png|Tif Files (*.Tif)|*.Tif|Pdf Files (*.pdf)|*.pdf"
-        openDlg.InitialDirectory = g_strScanCropPath(0) & "\ACCEPTED_FORMS"
+        openDlg.InitialDirectory = g_strScanCropPath(0) & "/ACCEPTED_FORMS"
         Dim _fname As String
         Dim strFilename As String
         ' Cancel returns before any image or path is cleared.
@@ -112,30 +112,30 @@ Partial Public Class transpPrivewForm
                         ' The copy, with overwrite, runs before the delete. If the copy throws,
                         ' the Catch below exits and the original stays in place. The delete is
                         ' permanent and skips the Recycle Bin.
-                        My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & _fname, True)
-                        My.Computer.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & _fname, True)
+                        FileIO.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                         Exit Sub
                     End If
                 Else
                     intSucess = 0
                     MessageBox.Show("This file is Invalid and Rejected " & strFullPath, "Invalid File", MessageBoxButtons.OK)
-                    My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & _fname, True)
-                    My.Computer.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                    My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & _fname, True)
+                    FileIO.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     Exit Sub
                 End If
             ElseIf Len(strFilenameOnly) = 15 Then
                 If IsNumeric(Mid(strFilenameOnly, 1, 15)) = False Then
                     intSucess = 0
                     MessageBox.Show("This file is Invalid and Rejected " & strFullPath, "Invalid File", MessageBoxButtons.OK)
-                    My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & _fname, True)
-                    My.Computer.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                    My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & _fname, True)
+                    FileIO.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     Exit Sub
                 End If
             Else
                 intSucess = 0
                 MessageBox.Show("This file is Invalid and Rejected : " & strFullPath, "Invalid File", MessageBoxButtons.OK)
-                My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & _fname, True)
-                My.Computer.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                My.Computer.FileSystem.CopyFile(strFullPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & _fname, True)
+                FileIO.FileSystem.DeleteFile(strFullPath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                 Exit Sub
             End If
         Catch ex As Exception
@@ -171,7 +171,7 @@ Partial Public Class transpPrivewForm
                 str = Nothing
                 ' With wildcards on both sides, every .Jpg in PANFORMS whose name contains this
                 ' part counts as a page. The navigation buttons are not changed on this path.
-                str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & arrFilename(0) & "*.Jpg")
+                str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & arrFilename(0) & "*.Jpg")
                 Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
                 lblPdfPageCounts.Text = str.Length
                 lblPdfPageCount.Text = 1
@@ -181,7 +181,7 @@ Partial Public Class transpPrivewForm
                 If UCase(Mid(strFilename, 1, 4)) = UCase("FORM") Then
                     Dim str As String()
                     str = Nothing
-                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "Form_" & arrFilename(1) & "*.Jpg")
+                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "Form_" & arrFilename(1) & "*.Jpg")
                     ' Navigation appears only when more than one page image is found. With one
                     ' page, the buttons and counters are hidden.
                     If str.Length > 1 Then
@@ -209,7 +209,7 @@ Partial Public Class transpPrivewForm
                 Else
                     Dim str As String()
                     str = Nothing
-                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", arrFilename(0) & "*.Jpg")
+                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", arrFilename(0) & "*.Jpg")
                     If str.Length > 1 Then
                         btnNextPdf.Visible = True
                         btnPreviousPdf.Visible = True
@@ -236,7 +236,7 @@ Partial Public Class transpPrivewForm
                 If UCase(Mid(strFilenameOnly, 1, 4)) = UCase("FORM") Then
                     Dim str As String()
                     str = Nothing
-                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "Form_" & arrFilename(1) & "*.Jpg")
+                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "Form_" & arrFilename(1) & "*.Jpg")
                     If str.Length > 1 Then
                         btnNextPdf.Visible = True
                         btnPreviousPdf.Visible = True
@@ -261,7 +261,7 @@ Partial Public Class transpPrivewForm
                 Else
                     Dim str As String()
                     str = Nothing
-                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", arrFilename(0) & "*.Jpg")
+                    str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", arrFilename(0) & "*.Jpg")
                     If str.Length > 1 Then
                         btnNextPdf.Visible = True
                         btnPreviousPdf.Visible = True
@@ -317,15 +317,15 @@ Partial Public Class transpPrivewForm
             imgStrArr = Nothing
             ' If no file matches, imgStrArr(0) throws before the counter is advanced, and the
             ' Catch leaves the shown page as it was.
-            imgStrArr = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
+            imgStrArr = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             Dim intPdfLength As Integer
             intPdfLength = imgStrArr.Length
             lblPdfPageCounts.Text = intPdfLength
             Dim ArrayImageFormat() As String
             ' The split runs over the full path, so the folder is part of the first piece. The
             ' page path is rebuilt from the first match with the last piece replaced by the page
-            ' number. For ...\PANFORMS\Form_123456789012345_1.jpg this gives three pieces, and
-            ' page 2 becomes ...\PANFORMS\Form_123456789012345_2.jpg. An underscore anywhere in
+            ' number. For .../PANFORMS/Form_123456789012345_1.Jpg this gives three pieces, and
+            ' page 2 becomes .../PANFORMS/Form_123456789012345_2.Jpg. An underscore anywhere in
             ' the folder path adds a piece.
             ArrayImageFormat = Split(imgStrArr(0), "_")
 
@@ -337,25 +337,25 @@ Partial Public Class transpPrivewForm
             If intNextPDFBtnPressed <= intPdfLength Then
                 If ArrayImageFormat.Length = 3 Then
 
-                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
                     crobPictureBox.Image = Image.FromStream(fs1)
                     fs1.Close()
                     crobPictureBox.Refresh()
                 Else
-                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
                     crobPictureBox.Image = Image.FromStream(fs1)
                     fs1.Close()
                     crobPictureBox.Refresh()
                 End If
             Else
                 If ArrayImageFormat.Length = 3 Then
-                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intPdfLength & ".jpg", FileMode.Open, FileAccess.Read)
+                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intPdfLength & ".Jpg", FileMode.Open, FileAccess.Read)
                     crobPictureBox.Image = Image.FromStream(fs1)
 
                     crobPictureBox.Refresh()
                     fs1.Close()
                 Else
-                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intPdfLength & ".jpg", FileMode.Open, FileAccess.Read)
+                    Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intPdfLength & ".Jpg", FileMode.Open, FileAccess.Read)
                     crobPictureBox.Image = Image.FromStream(fs1)
 
                     crobPictureBox.Refresh()

@@ -13,10 +13,9 @@ Partial Public Class transpPrivewForm
     Private Sub cropSaveBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cropSaveBtn.Click
 
         ' Example: batch "000012" and acknowledgement "345" give
-        ' <root>\000012\000012_Photo\345_Photo.Jpg. btnBulkCrop_Click creates these folders as
-        ' _PHOTO and _SIG, and Windows paths ignore case.
-        strSaveCroppedPhotoFileName = g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_Photo\" & txtAckNo.Text & "_Photo.Jpg"
-        strSaveCroppedSignFileName = g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_Sig\" & txtAckNo.Text & "_Sig.Jpg"
+        ' <root>/000012/000012_PHOTO/345_Photo.Jpg, in the folders btnBulkCrop_Click creates.
+        strSaveCroppedPhotoFileName = g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO/" & txtAckNo.Text & "_Photo.Jpg"
+        strSaveCroppedSignFileName = g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG/" & txtAckNo.Text & "_Sig.Jpg"
 
         Dim SizeInKbs As String
         Dim SizeInKbsSig As String
@@ -162,9 +161,9 @@ Partial Public Class transpPrivewForm
                 ' The form is copied to ACCEPTED_FORMS, overwriting a file of the same name,
                 ' before the source is deleted. If the copy throws, the delete is skipped and the
                 ' form stays in place. Errors are ignored either way.
-                My.Computer.FileSystem.CopyFile(strSourceFileNM, g_strScanCropPath(0) & "\ACCEPTED_FORMS\" & filename, True)
+                My.Computer.FileSystem.CopyFile(strSourceFileNM, g_strScanCropPath(0) & "/ACCEPTED_FORMS/" & filename, True)
 
-                My.Computer.FileSystem.DeleteFile(strSourceFileNM, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(strSourceFileNM, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
 
             Catch ex As Exception
 
@@ -173,11 +172,11 @@ Partial Public Class transpPrivewForm
             Try
                 Dim matchedFiles As String() = Nothing
                 ' The pattern matches the acknowledgement number anywhere in the name. For
-                ' example, "345" also matches "12345_a.JPG". The loop variable is the Short field
+                ' example, "345" also matches "12345_a.Jpg". The loop variable is the Short field
                 ' i.
-                matchedFiles = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.JPG")
+                matchedFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
                 For i = 0 To matchedFiles.Length - 1
-                    My.Computer.FileSystem.DeleteFile(matchedFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    FileIO.FileSystem.DeleteFile(matchedFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                 Next
 
 
@@ -269,35 +268,35 @@ Partial Public Class transpPrivewForm
             ' characters are left as they are.
             GetBatchNumber()
 
-            Dim exists As Boolean = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO")
+            Dim exists As Boolean = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO")
 
             If Not exists Then
-                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO")
+                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO")
             End If
 
-            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG")
+            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG")
 
 
             If Not exists Then
-                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG")
+                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG")
             End If
 
-            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\REJECTED_FORMS")
+            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/REJECTED_FORMS")
 
             If Not exists Then
-                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\REJECTED_FORMS")
+                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/REJECTED_FORMS")
             End If
 
-            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\ACCEPTED_FORMS")
+            exists = My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/ACCEPTED_FORMS")
 
             If Not exists Then
-                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\ACCEPTED_FORMS")
+                My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/ACCEPTED_FORMS")
             End If
 
             Dim arrImage() As String = Split(g_strScanCropPath(1), ":")
             files = Nothing
             ' Every file in PANFORMS counts toward the total, whatever its extension.
-            files = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+            files = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
             glblTotalFiles.Text = files.Length
 
             For j As Integer = 0 To files.Length - 1

@@ -43,10 +43,10 @@ Partial Public Class transpPrivewForm
                             ' The copy runs before the delete and overwrites any earlier reject
                             ' with the same name. If the copy throws, the delete is skipped and
                             ' the scan stays in place.
-                            My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strSourceFileNmDir, True)
-                            My.Computer.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                            My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strSourceFileNmDir, True)
+                            FileIO.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                             Dim listfilesP() As String = Nothing
-                            listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                            listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                             ' The label text is converted to a number implicitly, so the label
                             ' must always hold a number.
                             gLblFilesRejected.Text = gLblFilesRejected.Text + 1
@@ -60,10 +60,10 @@ Partial Public Class transpPrivewForm
                         intSucessFlag = 0
                         intNextPDFBtnPressed = 1
                         MessageBox.Show("This file is Invalid and Rejected " + strSourceFile, "Invalid File", MessageBoxButtons.OK)
-                        My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strSourceFileNmDir, True)
-                        My.Computer.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strSourceFileNmDir, True)
+                        FileIO.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                         Dim listfilesP() As String = Nothing
-                        listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                        listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                         gLblFilesRejected.Text = gLblFilesRejected.Text + 1
                         glblTotalFiles.Text = listfilesP.Length
                         listfilesP = Nothing
@@ -74,10 +74,10 @@ Partial Public Class transpPrivewForm
                         intSucessFlag = 0
                         intNextPDFBtnPressed = 1
                         MessageBox.Show("This file is Invalid and Rejected " + strSourceFile, "Invalid File", MessageBoxButtons.OK)
-                        My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strSourceFileNmDir, True)
-                        My.Computer.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                        My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strSourceFileNmDir, True)
+                        FileIO.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                         Dim listfilesP() As String = Nothing
-                        listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                        listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                         gLblFilesRejected.Text = gLblFilesRejected.Text + 1
                         glblTotalFiles.Text = listfilesP.Length
                         listfilesP = Nothing
@@ -87,10 +87,10 @@ Partial Public Class transpPrivewForm
                     intSucessFlag = 0
                     intNextPDFBtnPressed = 1
                     MessageBox.Show("This file is Invalid and Rejected : " + strSourceFile, "Invalid File", MessageBoxButtons.OK)
-                    My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strSourceFileNmDir, True)
-                    My.Computer.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                    My.Computer.FileSystem.CopyFile(strSourceFile, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strSourceFileNmDir, True)
+                    FileIO.FileSystem.DeleteFile(strSourceFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                     Dim listfilesP() As String = Nothing
-                    listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                    listfilesP = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                     gLblFilesRejected.Text = gLblFilesRejected.Text + 1
                     glblTotalFiles.Text = listfilesP.Length
                     listfilesP = Nothing
@@ -130,7 +130,7 @@ Partial Public Class transpPrivewForm
                 ' An empty or Nothing path means the conversion produced no page. The file is
                 ' counted as rejected, but it is not moved.
                 If strSourceImagePath = "" Or strSourceImagePath Is Nothing Then
-                    strListFiles = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                    strListFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                     gLblFilesProcessed.Text = strListFiles.Length
                     gLblFilesRejected.Text = gLblFilesRejected.Text + 1
                     strListFiles = Nothing
@@ -146,7 +146,7 @@ Partial Public Class transpPrivewForm
                         aFilesPhotoWithoutAckNo = Nothing
                         ' The wildcard matches the prefix anywhere in the name, so the count
                         ' includes every page image whose name contains this number.
-                        aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & strPrefix(0) & "*.Jpg")
+                        aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & strPrefix(0) & "*.Jpg")
                         CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
                         ' In this branch the page labels are shown, but the next and previous
                         ' buttons keep their current visibility.
@@ -161,7 +161,7 @@ Partial Public Class transpPrivewForm
                             aFilesPhotoWithoutAckNo = Nothing
                             ' Counts the page images for this acknowledgement number. Example:
                             ' Form_123456789012345_1.jpg and Form_123456789012345_2.jpg give 2.
-                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "Form_" & strPrefix(1) & "*.Jpg")
+                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "Form_" & strPrefix(1) & "*.Jpg")
                             ' The navigation controls appear only when there is more than one
                             ' page. The position always starts at page 1.
                             If aFilesPhotoWithoutAckNo.Length > 1 Then
@@ -188,7 +188,7 @@ Partial Public Class transpPrivewForm
                             CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
                         Else
                             aFilesPhotoWithoutAckNo = Nothing
-                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", strPrefix(0) & "*.Jpg")
+                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", strPrefix(0) & "*.Jpg")
                             If aFilesPhotoWithoutAckNo.Length > 1 Then
                                 btnNextPdf.Visible = True
                                 btnPreviousPdf.Visible = True
@@ -217,7 +217,7 @@ Partial Public Class transpPrivewForm
                         ' 1 is still the acknowledgement number.
                         If UCase(Mid(strsourceFileWithouExt1, 1, 4)) = UCase("FORM") Then
                             aFilesPhotoWithoutAckNo = Nothing
-                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "Form_" & strPrefix(1) & "*.Jpg")
+                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "Form_" & strPrefix(1) & "*.Jpg")
                             If aFilesPhotoWithoutAckNo.Length > 1 Then
                                 btnNextPdf.Visible = True
                                 btnPreviousPdf.Visible = True
@@ -241,7 +241,7 @@ Partial Public Class transpPrivewForm
                             CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
                         Else
                             aFilesPhotoWithoutAckNo = Nothing
-                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", strPrefix(0) & "*.Jpg")
+                            aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", strPrefix(0) & "*.Jpg")
                             If aFilesPhotoWithoutAckNo.Length > 1 Then
                                 btnNextPdf.Visible = True
                                 btnPreviousPdf.Visible = True
@@ -303,8 +303,8 @@ Partial Public Class transpPrivewForm
                     crobPictureBox1.Image.Dispose()
                     crobPictureBox1.Image = Nothing
                 End If
-                My.Computer.FileSystem.DeleteFile(strAcceptedFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
-                My.Computer.FileSystem.DeleteFile(strSourceFileNM, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(strAcceptedFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                FileIO.FileSystem.DeleteFile(strSourceFileNM, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
 
             Catch ex As Exception
             End Try
@@ -335,13 +335,13 @@ Partial Public Class transpPrivewForm
         ' Contains is case-sensitive, and UCase acts on its True/False result, not on the name.
         ' "photo" in lower case does not match.
         If UCase(strFileNm.Contains("Photo")) Then
-            Formatfilenm = strDirectory + "\" + Format(txtAckNo.Text, "000000000000000") + "_Photo.JPG"
+            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Photo.JPG"
             ' The bytes are already in memory, so the source can go before the rewrite. If the
             ' rewrite then fails, the crop no longer exists on disk.
-            My.Computer.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+            FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         ElseIf UCase(strFileNm.Contains("Sig")) Then
-            Formatfilenm = strDirectory + "\" + Format(txtAckNo.Text, "000000000000000") + "_Sig.JPG"
-            My.Computer.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Sig.JPG"
+            FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         End If
 
         ConvertBytesToImageFile(bytImageFileData, Formatfilenm, gSum, "1.6", txtAckNo)

@@ -56,7 +56,7 @@ Partial Public Class transpPrivewForm
             Try
                 ' The last argument overwrites any earlier rejected file with the same name in
                 ' REJECTED_FORMS.
-                My.Computer.FileSystem.CopyFile(strFileGetName, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strFileName, True)
+                My.Computer.FileSystem.CopyFile(strFileGetName, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strFileName, True)
             Catch Exp As Exception
 
             End Try
@@ -65,12 +65,12 @@ Partial Public Class transpPrivewForm
                 strDirListGlobal = Nothing
                 ' txtAckNo.Text changes only when a file is accepted, so this deletes the JPGs
                 ' that match the acknowledgement number last shown. If the box is empty, the
-                ' pattern becomes "**.JPG" and matches every JPG in PANFORMS.
-                strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.JPG")
+                ' pattern becomes "**.Jpg" and matches every JPG in PANFORMS.
+                strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
 
                 Dim i As Integer
                 For i = 0 To strDirListGlobal.Length - 1
-                    My.Computer.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                 Next
             Catch Exp As Exception
 
@@ -86,13 +86,13 @@ Partial Public Class transpPrivewForm
                 ' Only PDF and TIFF sources are removed after the copy. A rejected JPG source
                 ' stays where it is.
                 If UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF" Then
-                    My.Computer.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    FileIO.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                 End If
             Catch expReject As Exception
             End Try
 
             Dim strDirList() As String = Nothing
-            strDirList = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+            strDirList = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
             ' The total is recounted from PANFORMS after the deletions above. The rejected label
             ' is parsed with CDbl, so it must always hold a number.
             glblTotalFiles.Text = strDirList.Length
@@ -115,7 +115,7 @@ Partial Public Class transpPrivewForm
                 strFileGetName = strSourceFile
                 strFileName = System.IO.Path.GetFileName(strFileGetName)
                 Try
-                    System.IO.File.Copy(strFileGetName, g_strScanCropPath(0) & "\REJECTED_FORMS\" & strFileName, True)
+                    System.IO.File.Copy(strFileGetName, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strFileName, True)
                 Catch Exp As Exception
 
                 End Try
@@ -123,11 +123,11 @@ Partial Public Class transpPrivewForm
                 Try
                     Dim strDirListGlobal() As String
                     strDirListGlobal = Nothing
-                    strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.JPG")
+                    strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
 
                     Dim i As Integer
                     For i = 0 To strDirListGlobal.Length - 1
-                        My.Computer.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     Next
                 Catch Exp As Exception
 
@@ -137,7 +137,7 @@ Partial Public Class transpPrivewForm
                 Try
 
                     If UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF" Then
-                        My.Computer.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        FileIO.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     End If
                     ' intsucess is set to 0 again below, so it ends at 0 even if the delete
                     ' throws.
@@ -154,7 +154,7 @@ Partial Public Class transpPrivewForm
 
 
 
-                strDirList = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+                strDirList = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
                 glblTotalFiles.Text = strDirList.Length
                 gLblFilesRejected.Text = CDbl(gLblFilesRejected.Text) + 1
                 strDirList = Nothing

@@ -150,7 +150,7 @@ Partial Public Class transpPrivewForm
         ' The file is removed before the new bytes are written. An error inside the Try below is
         ' swallowed and leaves no file at this path.
         If My.Computer.FileSystem.FileExists(strFileName) Then
-            My.Computer.FileSystem.DeleteFile(strFileName, _
+            FileIO.FileSystem.DeleteFile(strFileName, _
             FileIO.UIOption.OnlyErrorDialogs, _
             FileIO.RecycleOption.DeletePermanently)
         End If
@@ -185,7 +185,7 @@ Partial Public Class transpPrivewForm
 
             ' Page files follow the Name_N.Jpg naming written by ConvertTIFF2Jpeg. With no match,
             ' strdir(0) throws and the Catch resets the page to 1.
-            strdir = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
+            strdir = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             Dim intTot As Integer = strdir.Length
 
             ' The whole path is split on "_", so underscores in folder names change the count.
@@ -201,15 +201,15 @@ Partial Public Class transpPrivewForm
                 intNextPDFBtnPressed = 1
 
                 If arrfileN.Length = 3 Then
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
                     fs1.Close()
 
                 Else
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
@@ -224,16 +224,16 @@ Partial Public Class transpPrivewForm
 
 
                 If arrfileN.Length = 3 Then
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
                     fs1.Close()
 
                 Else
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
@@ -248,16 +248,16 @@ Partial Public Class transpPrivewForm
                 ' 1.
                 intNextPDFBtnPressed = 1
                 If arrfileN.Length = 3 Then
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
                     fs1.Close()
                 Else
 
-                    ' Open the file with file extension .jpg
-                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".jpg", FileMode.Open, FileAccess.Read)
+                    ' Open the file with file extension .Jpg
+                    Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
                     crobPictureBox.Image = Image.FromStream(fs1)
                     crobPictureBox.Refresh()
@@ -308,7 +308,7 @@ Partial Public Class transpPrivewForm
 
                 Try
                     ' A failed copy is ignored, and the source may still be deleted below.
-                    My.Computer.FileSystem.CopyFile(strImgPath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & fNameRej, True)
+                    My.Computer.FileSystem.CopyFile(strImgPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & fNameRej, True)
                 Catch ex As Exception
                 End Try
 
@@ -321,10 +321,10 @@ Partial Public Class transpPrivewForm
 
                     ' An empty acknowledgement number makes this pattern match every JPG in
                     ' PANFORMS, and all of them are deleted.
-                    strFiles = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*" & txtAckNo.Text & "*.JPG")
+                    strFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
 
                     For i As Integer = 0 To strFiles.Length - 1
-                        My.Computer.FileSystem.DeleteFile(strFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        FileIO.FileSystem.DeleteFile(strFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     Next
 
                 Catch ex As Exception
@@ -342,7 +342,7 @@ Partial Public Class transpPrivewForm
                     ' stays in place after the copy.
                     If UCase(fExtension) = ".PDF" Or UCase(fExtension) = ".TIF" _
                         Or UCase(fExtension) = ".TIFF" Then
-                        My.Computer.FileSystem.DeleteFile(strImgPath, _
+                        FileIO.FileSystem.DeleteFile(strImgPath, _
                              FileIO.UIOption.OnlyErrorDialogs, _
                              FileIO.RecycleOption.DeletePermanently)
                     End If
@@ -535,12 +535,12 @@ Partial Public Class transpPrivewForm
             For index As Integer = 0 To frameCount - 1
                 Using stream As New MemoryStream
                     Input.SelectActiveFrame(objDimension, index)
-                    Input.Save(g_strScanCropPath(0) & "\PANFORMS\" & FileName & "_" & index + 1 & ".Jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    Input.Save(g_strScanCropPath(0) & "/PANFORMS/" & FileName & "_" & index + 1 & ".Jpg", Drawing.Imaging.ImageFormat.Jpeg)
                 End Using
             Next
 
             intSucessResult = 1
-            Return g_strScanCropPath(0) & "\PANFORMS\" & FileName & "_1.Jpg"
+            Return g_strScanCropPath(0) & "/PANFORMS/" & FileName & "_1.Jpg"
 
         Catch ex As Exception
             ' To Handle tiff file 
@@ -554,10 +554,10 @@ Partial Public Class transpPrivewForm
             Dim fName As String = System.IO.Path.GetFileName(strImagepath)
             ' This copy is outside any Try. A failed copy throws out of the function and skips the
             ' rejection steps below.
-            My.Computer.FileSystem.CopyFile(strImagepath, g_strScanCropPath(0) & "\REJECTED_FORMS\" & fName, True)
+            My.Computer.FileSystem.CopyFile(strImagepath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & fName, True)
 
             Try
-                My.Computer.FileSystem.DeleteFile(strImagepath, _
+                FileIO.FileSystem.DeleteFile(strImagepath, _
                  FileIO.UIOption.OnlyErrorDialogs, _
                  FileIO.RecycleOption.DeletePermanently)
             Catch ex1 As Exception
@@ -571,7 +571,7 @@ Partial Public Class transpPrivewForm
             strFiles = Nothing
 
             ' The processed count is set to the number of files now in PANFORMS, not incremented.
-            strFiles = Directory.GetFiles(g_strScanCropPath(0) & "\PANFORMS", "*.*")
+            strFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
             gLblFilesProcessed.Text = strFiles.Length
 
             gLblFilesRejected.Text = gLblFilesRejected.Text + 1

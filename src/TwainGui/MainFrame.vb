@@ -45,21 +45,21 @@ Public Class MainFrame
             Dim dcs As String
             '  The following code deletes all the Rejected files from Pan Forms Folder
             'DetectImageNew.ModSC.g_strScanCropPath(0) is the base path for ScanCrop
-            files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS", "*.*")
+            files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS", "*.*")
             Dim i As Integer
             ' A file in REJECTED_FORMS removes the same-named file from PANFORMS, and the
             ' REJECTED_FORMS copy stays.
             For i = 0 To files.Length - 1
                 f = System.IO.Path.GetFileName(files(i))
-                CheckFile = My.Computer.FileSystem.FileExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "\PANFORMS\" & f)
+                CheckFile = My.Computer.FileSystem.FileExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/PANFORMS/" & f)
                 If CheckFile = True Then
-                    My.Computer.FileSystem.DeleteFile(DetectImageNew.ModSC.g_strScanCropPath(0) & "\PANFORMS\" & f, FileIO.UIOption.OnlyErrorDialogs, _
+                    FileIO.FileSystem.DeleteFile(DetectImageNew.ModSC.g_strScanCropPath(0) & "/PANFORMS/" & f, FileIO.UIOption.OnlyErrorDialogs, _
                                                                                  FileIO.RecycleOption.DeletePermanently)
                 End If
             Next
 
             files = Nothing
-            files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0) & "\PANFORMS", "*.Jpg")
+            files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0) & "/PANFORMS", "*.Jpg")
             Dim ff As String
             If files.Length > 0 Then
                 Dim i1 As Integer
@@ -352,17 +352,17 @@ Public Class MainFrame
 
     ''' <summary>
     ''' Saves both crops as &lt;ack&gt;_Photo.Jpg and &lt;ack&gt;_Sig.Jpg under
-    ''' &lt;base&gt;\&lt;batch&gt;\&lt;batch&gt;_PHOTO and _SIG. The order is compressed write,
+    ''' &lt;base&gt;/&lt;batch&gt;/&lt;batch&gt;_PHOTO and _SIG. The order is compressed write,
     ''' resized overwrite, checksum append, then trailer rebuild.
     ''' </summary>
     Private Sub cropSaveBtn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cropSaveBtn.Click
-        strSaveCroppedPhotoFileName = g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO\" & txtAckNo.Text & "_Photo.Jpg"
-        strSaveCroppedSignFileName = g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG\" & txtAckNo.Text & "_Sig.Jpg"
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_PHOTO")
+        strSaveCroppedPhotoFileName = g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO/" & txtAckNo.Text & "_Photo.Jpg"
+        strSaveCroppedSignFileName = g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG/" & txtAckNo.Text & "_Sig.Jpg"
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_PHOTO")
         End If
-        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG") = False Then
-            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "\" & txtBatch.Text & "\" & txtBatch.Text & "_SIG")
+        If My.Computer.FileSystem.DirectoryExists(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG") = False Then
+            My.Computer.FileSystem.CreateDirectory(g_strScanCropPath(0) & "/" & txtBatch.Text & "/" & txtBatch.Text & "_SIG")
         End If
 
         Dim psi As clsFileUpload = New clsFileUpload
@@ -588,31 +588,31 @@ Public Class MainFrame
 
         Dim ServerFileExist As Boolean
 
-        Dim strReaders As StreamReader = File.OpenText(Application.StartupPath & "\ScanCropPath.txt")
+        Dim strReaders As StreamReader = File.OpenText(Application.StartupPath & "/ScanCropPath.txt")
         DetectImageNew.ModSC.g_strScanCropPath = Split(strReaders.ReadToEnd.ToString.Trim, "~")
 
         Dim ArrUploadThreshold As String() = Split(g_strScanCropPath(1), ":")
 
         'Code Created to create the REJECTED_FORMS if it does not exist
-        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS")
+        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS")
         If ServerFileExist = False Then
-            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "\REJECTED_FORMS")
+            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS")
         End If
         'Code Created to create the ACCEPTED_FORMS if it does not exist
-        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "\ACCEPTED_FORMS")
+        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/ACCEPTED_FORMS")
         If ServerFileExist = False Then
-            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "\ACCEPTED_FORMS")
+            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "/ACCEPTED_FORMS")
         End If
         'Code Created to create the SCANNED_PDF if it does not exist
-        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "\SCANNED_PDF")
+        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/SCANNED_PDF")
         If ServerFileExist = False Then
-            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "\SCANNED_PDF")
+            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "/SCANNED_PDF")
         End If
 
         'Code Created to create the PANFORMS if it does not exist
-        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "\PANFORMS")
+        ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/PANFORMS")
         If ServerFileExist = False Then
-            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "\PANFORMS")
+            My.Computer.FileSystem.CreateDirectory(DetectImageNew.ModSC.g_strScanCropPath(0) & "/PANFORMS")
         End If
 
         Return True
@@ -643,12 +643,12 @@ Public Class MainFrame
         ' test is just whether the name contains "Photo", case-sensitive. Names from
         ' cropSaveBtn_Click end in "_Photo.Jpg" or "_Sig.Jpg".
         If UCase(CStr(FNm.Contains("Photo"))) Then
-            Formatfilenm = FPath & "\" & Format(txtAckNo.Text, "000000000000000") & "_Photo.JPG"
-            My.Computer.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Photo.JPG"
+            FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
 
         ElseIf UCase(CStr(FNm.Contains("Sig"))) Then
-            Formatfilenm = FPath & "\" & Format(txtAckNo.Text, "000000000000000") & "_Sig.JPG"
-            My.Computer.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Sig.JPG"
+            FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
         End If
         ' "1.6" matches the version in the window title, and ModifyHexString's offsets assume it
         ' stays 3 characters.
@@ -765,7 +765,7 @@ Public Class MainFrame
         files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0), "*.jpg")
         Dim i As Integer
         For i = 0 To files.Length - 1
-            My.Computer.FileSystem.DeleteFile(files(i), FileIO.UIOption.OnlyErrorDialogs, _
+            FileIO.FileSystem.DeleteFile(files(i), FileIO.UIOption.OnlyErrorDialogs, _
                                                                                          FileIO.RecycleOption.DeletePermanently)
         Next
 
@@ -774,7 +774,7 @@ Public Class MainFrame
         files = Directory.GetFiles(DetectImageNew.ModSC.g_strScanCropPath(0), "*.pdf")
 
         For i = 0 To files.Length - 1
-            My.Computer.FileSystem.DeleteFile(files(i), FileIO.UIOption.OnlyErrorDialogs, _
+            FileIO.FileSystem.DeleteFile(files(i), FileIO.UIOption.OnlyErrorDialogs, _
                                                                                          FileIO.RecycleOption.DeletePermanently)
         Next
 
@@ -1014,7 +1014,7 @@ Public Class MainFrame
         ' The file is deleted before the rebuild, so if the conversion below throws, the catch
         ' leaves no file at this path.
         If My.Computer.FileSystem.FileExists(strFileName) Then
-            My.Computer.FileSystem.DeleteFile(strFileName, FileIO.UIOption.OnlyErrorDialogs, _
+            FileIO.FileSystem.DeleteFile(strFileName, FileIO.UIOption.OnlyErrorDialogs, _
                                                                       FileIO.RecycleOption.DeletePermanently)
         End If
         Try

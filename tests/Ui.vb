@@ -1,0 +1,126 @@
+Imports System.Reflection
+
+''' <summary>
+''' Test helpers: reach the forms' private members, answer the modal dialogs a handler opens, and
+''' make scratch folders and images.
+''' </summary>
+Public Module Ui
+
+    Private Const AnyMember As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.FlattenHierarchy
+
+    ''' <summary>What each modal dialog showed: "caption|text" for message boxes.</summary>
+    Public ReadOnly Shown As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Action(Of Form))
+    Private Watching As Boolean
+    Private Answering As Boolean
+
+    Public Function Field(ByVal target As Object, ByVal name As String) As Object
+        ' WithEvents fields are properties over a field named with a leading underscore.
+        Dim info As FieldInfo = If(target.GetType().GetField(name, AnyMember), target.GetType().GetField("_" & name, AnyMember))
+        Return info.GetValue(target)
+    End Function
+
+    ''' <summary>Calls a private method (a handler, say) with the given arguments.</summary>
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, AnyMember).Invoke(target, args)
+    End Function
+
+    Public Sub Click(ByVal target As Object, ByVal handler As String)
+        CallPrivate(target, handler, target, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>The next modal dialog is answered by pressing the button for result.</summary>
+    Public Sub Answer(ByVal result As DialogResult)
+        Answers.Enqueue(Sub(dialog) Press(dialog, result))
+    End Sub
+
+    ''' <summary>The next modal dialog is a file dialog: pick the file at path.</summary>
+    Public Sub ChooseFile(ByVal path As String)
+        Answers.Enqueue(Sub(dialog)
+                            Dim name As ComboBox = Descendants(dialog).OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                            name.Text = path
+                            Descendants(dialog).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>The next modal dialog is handed to act.</summary>
+    Public Sub Handle(ByVal act As Action(Of Form))
+        Answers.Enqueue(act)
+    End Sub
+
+    Public Sub ResetDialogs()
+        Shown.Clear()
+        Answers.Clear()
+        If Not Watching Then
+            AddHandler Application.Idle, AddressOf Watcher_Idle
+            Watching = True
+        End If
+    End Sub
+
+    Private Sub Watcher_Idle(ByVal sender As Object, ByVal e As EventArgs)
+        Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
+        If dialog Is Nothing OrElse Answering Then Return
+        Answering = True
+        Try
+            Dim text As Object = If(dialog.GetType().GetField("msgbox_text", AnyMember), Nothing)?.GetValue(dialog)
+            Shown.Add(dialog.Text & "|" & If(text, ""))
+            If Answers.Count > 0 Then
+                Answers.Dequeue()(dialog)
+            Else
+                Press(dialog, DialogResult.Cancel)
+            End If
+        Catch ex As Exception
+            ' Recorded for the test to see, and the dialog is closed so the handler can go on.
+            Shown.Add("error|" & ex.ToString())
+            dialog.Close()
+        Finally
+            Answering = False
+        End Try
+    End Sub
+
+    Private Sub Press(ByVal dialog As Form, ByVal result As DialogResult)
+        Dim handler As MethodInfo = dialog.GetType().GetMethod(result.ToString() & "Click", AnyMember)
+        If handler IsNot Nothing Then
+            handler.Invoke(dialog, New Object() {dialog, EventArgs.Empty})
+        ElseIf result = DialogResult.Cancel AndAlso dialog.CancelButton IsNot Nothing Then
+            dialog.CancelButton.PerformClick()
+        Else
+            dialog.DialogResult = result
+        End If
+    End Sub
+
+    Private Iterator Function Descendants(ByVal parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each grandChild As Control In Descendants(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    ''' <summary>A fresh base folder for ScanCropPath's field 0, with the folders MainFrame makes.</summary>
+    Public Function NewBase() As String
+        Dim base As String = Path.Combine(Path.GetTempPath(), "DetectImageNewTests", Guid.NewGuid().ToString("N"))
+        For Each folder As String In {"REJECTED_FORMS", "ACCEPTED_FORMS", "SCANNED_PDF", "PANFORMS"}
+            Directory.CreateDirectory(Path.Combine(base, folder))
+        Next
+        g_strScanCropPath = {base, "DPI:300", "KB:50"}
+        Return base
+    End Function
+
+    ''' <summary>Writes a JPEG (or PNG, by extension) of colour stripes at the given DPI.</summary>
+    Public Function MakeImage(ByVal path As String, ByVal width As Integer, ByVal height As Integer, ByVal dpi As Single, Optional ByVal grey As Boolean = False) As String
+        Using bmp As New Bitmap(width, height)
+            For x As Integer = 0 To width - 1
+                For y As Integer = 0 To height - 1
+                    Dim level As Integer = (x * 255) \ width
+                    bmp.SetPixel(x, y, If(grey, Color.FromArgb(level, level, level), Color.FromArgb(level, 40, 255 - level)))
+                Next
+            Next
+            bmp.SetResolution(dpi, dpi)
+            bmp.Save(path, If(path.ToLower().EndsWith(".png"), Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg))
+        End Using
+        Return path
+    End Function
+
+End Module
