@@ -123,4 +123,22 @@ Public Module Ui
         Return path
     End Function
 
+    ''' <summary>Writes a PDF with one page per JPEG, each page the size of its image.</summary>
+    Public Function MakePdf(ByVal path As String, ParamArray jpegs() As String) As String
+        Dim doc As New iTextSharp.text.Document()
+        Using fs As New FileStream(path, FileMode.Create)
+            iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
+            For Each jpeg As String In jpegs
+                Dim picture As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(jpeg)
+                picture.SetAbsolutePosition(0, 0)
+                doc.SetPageSize(New iTextSharp.text.Rectangle(picture.Width, picture.Height))
+                doc.SetMargins(0, 0, 0, 0)
+                If doc.IsOpen() Then doc.NewPage() Else doc.Open()
+                doc.Add(picture)
+            Next
+            doc.Close()
+        End Using
+        Return path
+    End Function
+
 End Module
