@@ -6,7 +6,8 @@ Public Class AdobeDetection
     End Sub
 
     Private Sub btnImageToPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImageToPDF.Click
-
+        Dim mStrFileName As String = BrowseFile()
+        oclsAdobeConversions.ImageToPDF(mStrFileName)
     End Sub
 
     ''' <summary>

@@ -1,4 +1,5 @@
 Imports System.Drawing.Imaging
+Imports System.IO
 
 ''' <summary>
 ''' State shared by MainFrame, the crop module (transpPrivewForm) and the converters.
@@ -40,6 +41,22 @@ Public Module ModSC
         Dim encoderParams As New EncoderParameters(1)
         encoderParams.Param(0) = New EncoderParameter(Encoder.Quality, intQuality)
         picBox.Image.Save(strFileName, jpegCodec, encoderParams)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the resolution into a saved JPEG's JFIF header in dots per inch, so that the DPI
+    ''' check reads it back. GDI+ on Windows writes it when saving; Mono's libgdiplus writes none.
+    ''' </summary>
+    Public Sub StampJpegResolution(ByVal strFileName As String, ByVal sngXDPI As Single, ByVal sngYDPI As Single)
+        Dim bytes() As Byte = File.ReadAllBytes(strFileName)
+        ' FF D8, the APP0 marker FF E0, its length, "JFIF" 0, the version, then units and densities.
+        If bytes.Length < 18 OrElse bytes(3) <> &HE0 OrElse System.Text.Encoding.ASCII.GetString(bytes, 6, 4) <> "JFIF" Then Exit Sub
+        bytes(13) = 1
+        bytes(14) = CByte(CInt(sngXDPI) \ 256)
+        bytes(15) = CByte(CInt(sngXDPI) Mod 256)
+        bytes(16) = CByte(CInt(sngYDPI) \ 256)
+        bytes(17) = CByte(CInt(sngYDPI) Mod 256)
+        File.WriteAllBytes(strFileName, bytes)
     End Sub
 
 End Module

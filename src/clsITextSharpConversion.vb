@@ -301,9 +301,11 @@ Public Class clsITextSharpConversion
 
                                 If chk = False Then
                                     myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg")
+                                    StampJpegResolution(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg", myImage.HorizontalResolution, myImage.VerticalResolution)
                                 Else
                                     g_JPGCreationCounter = g_JPGCreationCounter + 1
                                     myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_" & g_JPGCreationCounter & ".Jpg")
+                                    StampJpegResolution(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_" & g_JPGCreationCounter & ".Jpg", myImage.HorizontalResolution, myImage.VerticalResolution)
 
                                     obj = Nothing
                                     bytes = Nothing

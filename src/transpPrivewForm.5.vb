@@ -276,6 +276,15 @@ Partial Public Class transpPrivewForm
 
 
     ''' <summary>
+    ''' Shows the acknowledgement check panel, where OK compares the scanned barcode with Ack No.
+    ''' </summary>
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        pnlAckNo.Visible = True
+        pnlAckNo.BringToFront()
+        txtSBarCode.Focus()
+    End Sub
+
+    ''' <summary>
     ''' Cropping is unlocked only when the scanned barcode text exactly equals the typed
     ''' acknowledgement number, including case and spaces.
     ''' </summary>

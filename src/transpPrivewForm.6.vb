@@ -233,10 +233,9 @@ Partial Public Class transpPrivewForm
         ' open.
         If intYesNocancel = 1 Then
             g_FormVisibility = 0
-            ' The form is detached from the MDI parent and the main panels are shown and focused
-            ' before the form closes.
+            ' The main panels are shown and focused before the form closes. The form stays an MDI
+            ' child until then: under Mono, detaching a shown child ends the program's message loop.
             Me.SendToBack()
-            Me.MdiParent = Nothing
             MainFrame.PnlMainFrame.Visible = True
             MainFrame.PnlSc.Visible = True
             MainFrame.PnlMainFrame.BringToFront()

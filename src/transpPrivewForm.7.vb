@@ -536,6 +536,7 @@ Partial Public Class transpPrivewForm
                 Using stream As New MemoryStream
                     Input.SelectActiveFrame(objDimension, index)
                     Input.Save(g_strScanCropPath(0) & "/PANFORMS/" & FileName & "_" & index + 1 & ".Jpg", Drawing.Imaging.ImageFormat.Jpeg)
+                    StampJpegResolution(g_strScanCropPath(0) & "/PANFORMS/" & FileName & "_" & index + 1 & ".Jpg", Input.HorizontalResolution, Input.VerticalResolution)
                 End Using
             Next
 

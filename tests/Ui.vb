@@ -119,6 +119,7 @@ Public Module Ui
             Next
             bmp.SetResolution(dpi, dpi)
             bmp.Save(path, If(path.ToLower().EndsWith(".png"), Imaging.ImageFormat.Png, Imaging.ImageFormat.Jpeg))
+            If Not path.ToLower().EndsWith(".png") Then StampJpegResolution(path, dpi, dpi)
         End Using
         Return path
     End Function
@@ -137,6 +138,42 @@ Public Module Ui
                 doc.Add(picture)
             Next
             doc.Close()
+        End Using
+        Return path
+    End Function
+
+    ''' <summary>Writes an uncompressed RGB TIFF with one page per bitmap, at the given DPI.</summary>
+    Public Function MakeTiff(ByVal path As String, ByVal dpi As Integer, ParamArray pages() As Bitmap) As String
+        Using fs As New FileStream(path, FileMode.Create), w As New BinaryWriter(fs)
+            w.Write(New Byte() {&H49, &H49, 42, 0})
+            Dim nextIfdPointer As Long = fs.Position
+            w.Write(0)
+            For Each page As Bitmap In pages
+                Dim pixels As Long = fs.Position
+                For y As Integer = 0 To page.Height - 1
+                    For x As Integer = 0 To page.Width - 1
+                        Dim c As Color = page.GetPixel(x, y)
+                        w.Write(New Byte() {c.R, c.G, c.B})
+                    Next
+                Next
+                Dim extras As Long = fs.Position
+                w.Write(New Short() {8, 8, 8}.SelectMany(AddressOf BitConverter.GetBytes).ToArray())
+                w.Write(dpi) : w.Write(1) : w.Write(dpi) : w.Write(1)
+                Dim ifd As Long = fs.Position
+                fs.Position = nextIfdPointer : w.Write(CInt(ifd)) : fs.Position = ifd
+                ' tag, type (3 short, 4 long, 5 rational), count, value or offset
+                Dim entries(,) As Long = {{256, 4, 1, page.Width}, {257, 4, 1, page.Height}, {258, 3, 3, extras}, {259, 3, 1, 1},
+                    {262, 3, 1, 2}, {273, 4, 1, pixels}, {277, 3, 1, 3}, {278, 4, 1, page.Height}, {279, 4, 1, page.Width * page.Height * 3},
+                    {282, 5, 1, extras + 6}, {283, 5, 1, extras + 14}, {296, 3, 1, 2}}
+                w.Write(CShort(entries.GetLength(0)))
+                For i As Integer = 0 To entries.GetLength(0) - 1
+                    w.Write(CShort(entries(i, 0))) : w.Write(CShort(entries(i, 1))) : w.Write(CInt(entries(i, 2)))
+                    If entries(i, 1) = 3 AndAlso entries(i, 2) = 1 Then w.Write(CShort(entries(i, 3))) : w.Write(CShort(0)) Else w.Write(CInt(entries(i, 3)))
+                Next
+                nextIfdPointer = fs.Position
+                w.Write(0)
+                page.Dispose()
+            Next
         End Using
         Return path
     End Function
