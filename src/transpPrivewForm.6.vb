@@ -214,10 +214,11 @@ Partial Public Class transpPrivewForm
                     Panel1.HorizontalScroll.Visible = True
 
                     ' Scrolls the panel to its right edge. The scroll is set again after a 100 ms
-                    ' pause.
-                    Panel1.HorizontalScroll.Value = Panel1.HorizontalScroll.Maximum
+                    ' pause. AutoScrollPosition stops at the edge; under Mono, HorizontalScroll.Value
+                    ' = Maximum would scroll the whole page out of view.
+                    Panel1.AutoScrollPosition = New Point(Panel1.HorizontalScroll.Maximum, -Panel1.AutoScrollPosition.Y)
                     Threading.Thread.Sleep(100)
-                    Panel1.HorizontalScroll.Value = Panel1.HorizontalScroll.Maximum
+                    Panel1.AutoScrollPosition = New Point(Panel1.HorizontalScroll.Maximum, -Panel1.AutoScrollPosition.Y)
                     strTempFileName = ""
                     intsucess = 1
                 End If

@@ -354,8 +354,6 @@ Partial Class transpPrivewForm
         Me.btnPreviousPdf.Text = "&r"
         Me.ToolTip1.SetToolTip(Me.btnPreviousPdf, "Previous Page " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Alt + R")
         Me.btnPreviousPdf.UseVisualStyleBackColor = True
-        Me.btnPreviousPdf.Image = Global.DetectImageNew.My.Resources.Resources.arrow
-        Me.btnPreviousPdf.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnPreviousPdf.Visible = False
         Me.btnPreviousPdf.Name = "btnPreviousPdf"
         Me.btnPreviousPdf.TabIndex = 13
@@ -400,8 +398,6 @@ Partial Class transpPrivewForm
         Me.btnNextPdf.Text = "&e"
         Me.ToolTip1.SetToolTip(Me.btnNextPdf, "Next Page " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Alt + E")
         Me.btnNextPdf.UseVisualStyleBackColor = True
-        Me.btnNextPdf.Image = Global.DetectImageNew.My.Resources.Resources.arrow
-        Me.btnNextPdf.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
         Me.btnNextPdf.Visible = False
         Me.btnNextPdf.Name = "btnNextPdf"
         Me.btnNextPdf.TabIndex = 14

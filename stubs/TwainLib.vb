@@ -1,8 +1,8 @@
 ' Stand-in for the TWAIN source manager and a scanner (a device): one source whose pages are the
 ' image files in the folder named by the ScannerFolder setting in DetectImageNew.exe.config.
-' Acquire marks a transfer as pending and asks the window for a message; the next message that
-' MainFrame's filter passes here reports TransferReady, and TransferPictures hands over one packed
-' DIB (BITMAPINFOHEADER and 24-bit rows, bottom-up) per page in unmanaged memory.
+' Acquire posts the source's message to the window (through Mono's message queue); when MainFrame's
+' filter passes it here it reports TransferReady, and TransferPictures hands over one packed DIB
+' (BITMAPINFOHEADER and 24-bit rows, bottom-up) per page in unmanaged memory.
 Imports System.Configuration
 Imports System.Drawing.Imaging
 Imports System.IO
@@ -20,6 +20,8 @@ Namespace TwainLib
 
     Public Class Twain
         Private Const SourceName As String = "Folder scanner"
+        ' A private window message (WM_APP + 0x7E0) that the source posts when pages are ready.
+        Private Const WM_TWAIN_READY As Integer = &HA7E0
         Private m_Handle As IntPtr
         Private m_TransferPending As Boolean
 
@@ -39,12 +41,14 @@ Namespace TwainLib
 
         Public Sub Acquire()
             m_TransferPending = True
-            Dim window As Control = Control.FromHandle(m_Handle)
-            If window IsNot Nothing Then window.Invalidate()
+            Dim xplatUI As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+            Dim msgType As Type = GetType(Control).Assembly.GetType("System.Windows.Forms.Msg")
+            Dim post As Reflection.MethodInfo = xplatUI.GetMethod("PostMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, {GetType(IntPtr), msgType, GetType(IntPtr), GetType(IntPtr)}, Nothing)
+            post.Invoke(Nothing, New Object() {m_Handle, [Enum].ToObject(msgType, WM_TWAIN_READY), IntPtr.Zero, IntPtr.Zero})
         End Sub
 
         Public Function PassMessage(ByRef m As Message) As TwainCommand
-            If Not m_TransferPending OrElse m.HWnd <> m_Handle Then Return TwainCommand.Not
+            If Not m_TransferPending OrElse m.HWnd <> m_Handle OrElse m.Msg <> WM_TWAIN_READY Then Return TwainCommand.Not
             m_TransferPending = False
             Return TwainCommand.TransferReady
         End Function

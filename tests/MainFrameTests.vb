@@ -73,9 +73,16 @@ Public Class MainFrameTests
         CType(Field(frm, "txtBatch"), TextBox).Text = "42"
         CType(Field(frm, "txtAckNo"), TextBox).Text = "123456789012345"
 
+        ' The scanner's message reaches MainFrame's filter through the message loop.
         Click(frm, "menuItemScan_Click")
-        Dim filter As IMessageFilter = frm
-        Assert.That(filter.PreFilterMessage(Message.Create(frm.Handle, 0, IntPtr.Zero, IntPtr.Zero)), [Is].True)
+        Dim loopContext As New ApplicationContext
+        Dim started As DateTime = DateTime.Now
+        Dim transferred As EventHandler = Sub()
+                                              If frm.MdiChildren.Length > 0 OrElse (DateTime.Now - started).TotalSeconds > 10 Then loopContext.ExitThread()
+                                          End Sub
+        AddHandler Application.Idle, transferred
+        Application.Run(loopContext)
+        RemoveHandler Application.Idle, transferred
 
         Dim pages = frm.MdiChildren.OfType(Of PicForm)().ToList()
         Assert.That(pages.Select(Function(p) p.Text), [Is].EquivalentTo({"Scanning & Cropping Image1_Pic1", "Scanning & Cropping Image1_Pic2"}))

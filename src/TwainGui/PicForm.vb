@@ -16,12 +16,12 @@ Namespace TwainGui
             Me.picPage = New System.Windows.Forms.PictureBox()
             Me.picPage.Location = New System.Drawing.Point(0, 0)
             Me.picPage.Name = "picPage"
-            Me.picPage.SizeMode = System.Windows.Forms.PictureBoxSizeMode.AutoSize
             Me.AutoScroll = True
             Me.ClientSize = New System.Drawing.Size(640, 480)
             Me.Controls.Add(Me.picPage)
             Me.Name = "PicForm"
             Me.picPage.Image = BitmapFromDib(dibhandp)
+            Me.picPage.Size = Me.picPage.Image.Size
             Marshal.FreeHGlobal(dibhandp)
         End Sub
 
@@ -32,7 +32,7 @@ Namespace TwainGui
             Dim bitCount As Integer = Marshal.ReadInt16(dib, 14)
             Dim format As PixelFormat = If(bitCount = 32, PixelFormat.Format32bppRgb, PixelFormat.Format24bppRgb)
             Dim stride As Integer = ((width * bitCount \ 8 + 3) \ 4) * 4
-            Dim page As New Bitmap(width, Math.Abs(height), format)
+            Dim page As New Bitmap(width, Math.Abs(height))
             Dim data As BitmapData = page.LockBits(New Rectangle(0, 0, width, page.Height), ImageLockMode.WriteOnly, format)
             Dim row(stride - 1) As Byte
             For y As Integer = 0 To page.Height - 1
