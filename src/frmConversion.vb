@@ -17,8 +17,7 @@ Public Class frmConversion
     End Sub
 
     Private Sub btnHexToImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHexToImage.Click
-        ' Detach and dispose first: Image.FromFile keeps its file open, so the old image must
-        ' release it before that same file is deleted and rewritten below.
+        ' Detach and dispose the image shown before; the file behind it is rewritten below.
         Dim oldImage As Image = picBox.Image
         picBox.Image = Nothing
         If oldImage IsNot Nothing Then oldImage.Dispose()
@@ -41,7 +40,10 @@ Public Class frmConversion
         newFile.Close()
         Console.WriteLine("Successful")
         Try
-            picBox.Image = Image.FromFile(Application.StartupPath + "/" + fname)
+            ' A copy of the decoded file, which Mono can paint; the decoded file is released at once.
+            Using restored As Image = Image.FromFile(Application.StartupPath + "/" + fname)
+                picBox.Image = New Bitmap(restored)
+            End Using
         Catch ex As Exception
             MessageBox.Show("Image is Tampered", "Alert", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             picBox.Image = Nothing

@@ -338,25 +338,25 @@ Partial Public Class transpPrivewForm
                 If ArrayImageFormat.Length = 3 Then
 
                     Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     fs1.Close()
                     crobPictureBox.Refresh()
                 Else
                     Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     fs1.Close()
                     crobPictureBox.Refresh()
                 End If
             Else
                 If ArrayImageFormat.Length = 3 Then
                     Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & ArrayImageFormat(1) & "_" & intPdfLength & ".Jpg", FileMode.Open, FileAccess.Read)
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
 
                     crobPictureBox.Refresh()
                     fs1.Close()
                 Else
                     Dim fs1 As New FileStream(ArrayImageFormat(0) & "_" & intPdfLength & ".Jpg", FileMode.Open, FileAccess.Read)
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
 
                     crobPictureBox.Refresh()
                     fs1.Close()

@@ -179,15 +179,16 @@ Partial Public Class transpPrivewForm
 
                 objImage.Dispose()
                 ' The first accepted page fills crobPictureBox and the second fills
-                ' crobPictureBox1. If both boxes already hold images, neither is replaced.
+                ' crobPictureBox1. If both boxes already hold images, neither is replaced. Each box
+                ' gets a copy, which does not need the stream closed below (and paints under Mono).
                 If crobPictureBox.Image Is Nothing Then
 
-                    crobPictureBox.Image = Image.FromStream(fs)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs))
                     fs.Close()
                     crobPictureBox.Refresh()
                 Else
                     If crobPictureBox1.Image Is Nothing Then
-                        crobPictureBox1.Image = Image.FromStream(fs)
+                        crobPictureBox1.Image = New Bitmap(Image.FromStream(fs))
                         fs.Close()
                         crobPictureBox1.Refresh()
                         ' The page navigation controls appear only once the second box is filled.

@@ -203,7 +203,7 @@ Partial Public Class transpPrivewForm
                 If arrfileN.Length = 3 Then
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
 
@@ -211,7 +211,7 @@ Partial Public Class transpPrivewForm
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
 
@@ -227,7 +227,7 @@ Partial Public Class transpPrivewForm
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
 
@@ -235,7 +235,7 @@ Partial Public Class transpPrivewForm
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
 
@@ -251,7 +251,7 @@ Partial Public Class transpPrivewForm
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & arrfileN(1) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
                 Else
@@ -259,7 +259,7 @@ Partial Public Class transpPrivewForm
                     ' Open the file with file extension .Jpg
                     Dim fs1 As New FileStream(arrfileN(0) & "_" & intNextPDFBtnPressed & ".Jpg", FileMode.Open, FileAccess.Read)
 
-                    crobPictureBox.Image = Image.FromStream(fs1)
+                    crobPictureBox.Image = New Bitmap(Image.FromStream(fs1))
                     crobPictureBox.Refresh()
                     fs1.Close()
                 End If
