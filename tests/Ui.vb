@@ -52,17 +52,18 @@ Public Module Ui
         Shown.Clear()
         Answers.Clear()
         If Not Watching Then
-            AddHandler Application.Idle, AddressOf Watcher_Idle
+            AddHandler Application.Idle, AddressOf AnswerDialog
             Watching = True
         End If
     End Sub
 
-    Private Sub Watcher_Idle(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AnswerDialog(ByVal sender As Object, ByVal e As EventArgs)
         Dim dialog As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
         If dialog Is Nothing OrElse Answering Then Return
         Answering = True
         Try
-            Dim text As Object = If(dialog.GetType().GetField("msgbox_text", AnyMember), Nothing)?.GetValue(dialog)
+            ' Mono's message box keeps its text in msgbox_text; a dialog nobody answers is cancelled.
+            Dim text As Object = dialog.GetType().GetField("msgbox_text", AnyMember)?.GetValue(dialog)
             Shown.Add(dialog.Text & "|" & If(text, ""))
             If Answers.Count > 0 Then
                 Answers.Dequeue()(dialog)
