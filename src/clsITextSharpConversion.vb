@@ -391,7 +391,6 @@ Public Class clsITextSharpConversion
                                     ms.Close()
                                     ms.Flush()
 
-                                    myNewImage.Dispose()
                                 Catch ex As Exception
                                 End Try
 

@@ -172,7 +172,7 @@ Partial Public Class transpPrivewForm
                 ' With wildcards on both sides, every .Jpg in PANFORMS whose name contains this
                 ' part counts as a page. The navigation buttons are not changed on this path.
                 str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & arrFilename(0) & "*.Jpg")
-                Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
                 lblPdfPageCounts.Text = str.Length
                 lblPdfPageCount.Text = 1
                 lblPdfPageCounts.Visible = True
@@ -205,7 +205,7 @@ Partial Public Class transpPrivewForm
                         lblOf.Visible = False
                     End If
 
-                    Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
                 Else
                     Dim str As String()
                     str = Nothing
@@ -230,7 +230,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
                 End If
             ElseIf arrFilename.Length = 3 Then
                 If UCase(Mid(strFilenameOnly, 1, 4)) = UCase("FORM") Then
@@ -257,7 +257,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
                 Else
                     Dim str As String()
                     str = Nothing
@@ -282,7 +282,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(_fname, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
                 End If
 
             End If
@@ -294,10 +294,10 @@ Partial Public Class transpPrivewForm
             ' JPEG and PNG files are passed on without conversion, always with ".jpg" as the
             ' extension. A two-part name is passed on only when it begins with FORM.
             If ArrArray.Length = 1 Then
-                Call CheckFileProperties(_fname, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(0), intSucess)
+                Call CheckFileProperties(strFullPath, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(0), intSucess)
             ElseIf ArrArray.Length = 2 Then
                 If UCase(Mid(strFilenameOnly, 1, 4)) = UCase("FORM") Then
-                    Call CheckFileProperties(_fname, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(1), intSucess)
+                    Call CheckFileProperties(strFullPath, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(1), intSucess)
 
                 End If
             End If

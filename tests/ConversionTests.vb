@@ -103,8 +103,8 @@ Public Class ConversionTests
         Dim box1 As New PictureBox, box2 As New PictureBox
         Dim pdf As String = MakePdf(Path.Combine(source, "Form_123456789012345.pdf"), Jpeg("a.jpg", 120, 80), Jpeg("b.jpg", 90, 60))
         converter.ConvertPDFtoImages(pdf, btnNext, box1, box2, 0, 300)
-        Assert.That(box1.Image, [Is].Not.Null)
-        Assert.That(box2.Image, [Is].Not.Null)
+        Assert.That(box1.Image.Size, [Is].EqualTo(New Size(120, 80)))
+        Assert.That(box2.Image.Size, [Is].EqualTo(New Size(90, 60)))
         Assert.That(btnNext.Visible, [Is].True)
 
         ' A PNG page is stored deflated, not as a JPEG stream.

@@ -79,14 +79,25 @@ Public Class CropModuleTests
     Public Sub BrowseRejectsOutOfRangeDpiAndBlackAndWhite()
         Dim lowDpi As String = Jpeg(source, "111111111111111.jpg", 40, 30, 72)
         Browse(lowDpi, DialogResult.OK)
-        Assert.That(Shown.Last(), [Is].EqualTo("Alert..Image DPI|This file is Rejected : 111111111111111.jpg" & vbCrLf & vbCrLf & "DPI of Image is 72. It should be in the range of 96 to 300"))
+        Assert.That(Shown.Last(), [Is].EqualTo("Alert..Image DPI|This file is Rejected : " & lowDpi & vbCrLf & vbCrLf & "DPI of Image is 72. It should be in the range of 96 to 300"))
+        Assert.That(IO.File.Exists(Path.Combine(base, "REJECTED_FORMS", "111111111111111.jpg")))
 
         Dim grey As String = Jpeg(source, "222222222222222.jpg", 40, 30, 200, grey:=True)
         Browse(grey, DialogResult.OK)
-        Assert.That(Shown.Last(), [Is].EqualTo("Alert..Image Color|This file is Rejected : 222222222222222.jpg" & vbCrLf & vbCrLf & "Image is in Black & White"))
+        Assert.That(Shown.Last(), [Is].EqualTo("Alert..Image Color|This file is Rejected : " & grey & vbCrLf & vbCrLf & "Image is in Black & White"))
+        Assert.That(IO.File.Exists(Path.Combine(base, "REJECTED_FORMS", "222222222222222.jpg")))
         Assert.That(PageImage(), [Is].Null)
         ' Each Browse File starts the counters again.
         Assert.That(Ctl(Of Label)("gLblFilesRejected").Text, [Is].EqualTo("1"))
+    End Sub
+
+    <Test>
+    Public Sub BrowseMovesAPdfWithLowDpiPagesToRejected()
+        Dim pdf As String = MakePdf(Path.Combine(source, "Form_" & Ack & ".pdf"), Jpeg(source, "a.jpg", 120, 90, 150))
+        Browse(pdf, DialogResult.OK)
+        Assert.That(Shown.Last(), [Is].EqualTo("Alert..Image DPI|This file is Rejected : " & pdf & vbCrLf & vbCrLf & "DPI of Image is 150. It should be in the range of 198 to 302"))
+        Assert.That(IO.File.Exists(pdf), [Is].False)
+        Assert.That(IO.File.Exists(Path.Combine(base, "REJECTED_FORMS", "Form_" & Ack & ".pdf")))
     End Sub
 
     <Test>
