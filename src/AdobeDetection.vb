@@ -7,12 +7,12 @@ Public Class AdobeDetection
 
     Private Sub btnImageToPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImageToPDF.Click
         Dim mStrFileName As String = BrowseFile()
+        If mStrFileName Is Nothing Then Exit Sub
         oclsAdobeConversions.ImageToPDF(mStrFileName)
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing when the dialog is cancelled or throws, and both callers pass that result
-    ''' straight to the conversion.
+    ''' Returns Nothing when the dialog is cancelled or throws, and then the callers convert nothing.
     ''' </summary>
     Private Function BrowseFile() As String
 
@@ -36,11 +36,13 @@ Public Class AdobeDetection
     Private Sub btnPDFtoPDFA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPDFtoPDFA.Click
 
         Dim mStrFileName As String = BrowseFile()
+        If mStrFileName Is Nothing Then Exit Sub
         oclsAdobeConversions.savePDFtoPDFA(mStrFileName, ".PDF")
     End Sub
 
     Private Sub btnPdfToImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPdfToImage.Click
         Dim mStrFileName As String = BrowseFile()
+        If mStrFileName Is Nothing Then Exit Sub
         ' Both conversion buttons call the same method, and only the extension string passed
         ' second differs.
         oclsAdobeConversions.savePDFtoPDFA(mStrFileName, ".JPG")

@@ -36,8 +36,8 @@ Public Class ClsAdobeConversion
         ' Extension goes through GetExtension, so it needs a dot: ".pdf" or "a.pdf" match in any
         ' case, but "pdf" alone takes the JPEG branch.
         If (UCase(Path.GetExtension(Extension)) = UCase(".PDF")) Then
-            ' For a source ending in .pdf this targets the source's own path.
-            jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & ".pdf", "com.callas.preflight.pdfa")
+            ' The PDF/A copy goes beside the source as <name>_PDFA.pdf, so a PDF source is kept.
+            jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & "_PDFA.pdf", "com.callas.preflight.pdfa")
         Else
             If (AcroPDDoc.GetNumPages = 1) Then
                 jsObject.SaveAs(strDirPath & "/" & strOutputPdfa & ".jpg", "com.adobe.acrobat.jpeg")

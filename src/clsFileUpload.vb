@@ -36,6 +36,7 @@ Public Class clsFileUpload
 
                 'Call the webmethod UploadFile to upload file
                 strMessage = objWA.UploadFile(ImageData, strFileName)
+                objWA.Close()
                 fs.Close()
                 fs.Dispose()
 

@@ -34,9 +34,9 @@ Public Class clsITextSharpConversion
             ' Each output file gets its own reader, which is closed at the end of this iteration.
             Dim newreader As New PdfReader(filepath)
 
-            ' Only the exact casing ".Pdf" is removed from the name. For example, "Scan.Pdf"
-            ' becomes "Scan_1.Pdf", but "Scan.pdf" becomes "Scan.pdf_1.pdf".
-            strOutputFilePath = filepath.Replace(System.IO.Path.GetFileName(filepath), Convert.ToString(System.IO.Path.GetFileName(filepath).Replace(".Pdf", "") + "_" + i.ToString) & strFileExtn)
+            ' The extension is removed in any case, so "Scan.Pdf" becomes "Scan_1.Pdf" and
+            ' "Scan.pdf" becomes "Scan_1.pdf".
+            strOutputFilePath = filepath.Replace(System.IO.Path.GetFileName(filepath), Convert.ToString(System.IO.Path.GetFileNameWithoutExtension(filepath) + "_" + i.ToString) & strFileExtn)
 
             newreader.RemoveUnusedObjects()
 
@@ -96,12 +96,8 @@ Public Class clsITextSharpConversion
 
             doc.Close()
 
-            ' The passed destination is replaced. Output always goes beside the source with a .pdf
-            ' extension, for example "/s/a.jpg" becomes "/s/a.pdf".
-            dstFilename = System.IO.Path.GetFileNameWithoutExtension(srcFilename)
-
             ' This runs after doc.Close, so the stream holds the complete PDF.
-            File.WriteAllBytes(System.IO.Path.GetDirectoryName(srcFilename) & "/" & dstFilename & ".pdf", ms.ToArray())
+            File.WriteAllBytes(dstFilename, ms.ToArray())
 
         End Using
 
@@ -171,7 +167,7 @@ Public Class clsITextSharpConversion
 
             prefaceICCStream.Remove(PdfName.ALTERNATE)
             prefaceDict.Put(PdfName.DESTOUTPUTPROFILE, writer.AddToBody(prefaceICCStream).IndirectReference)
-            writer.ExtraCatalog.Put(PdfName.OUTPUTINTENT, New PdfArray(prefaceDict))
+            writer.ExtraCatalog.Put(PdfName.OUTPUTINTENTS, New PdfArray(prefaceDict))
 
             document.Open()
             writer.CreateXmpMetadata()
@@ -281,6 +277,8 @@ Public Class clsITextSharpConversion
                                 Catch exx As Exception
                                     obj = Nothing
                                     bytes = Nothing
+                                    pdfReader.Close()
+                                    RandomObj.Close()
                                     RandomObj = Nothing
                                     pdfReader = Nothing
                                     object1 = Nothing
@@ -302,6 +300,7 @@ Public Class clsITextSharpConversion
                                 If chk = False Then
                                     myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg")
                                     StampJpegResolution(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_1" & ".Jpg", myImage.HorizontalResolution, myImage.VerticalResolution)
+                                    myImage.Dispose()
                                 Else
                                     g_JPGCreationCounter = g_JPGCreationCounter + 1
                                     myImage.Save(ModSC.g_strScanCropPath(0) & "/PANFORMS/" & Path.GetFileNameWithoutExtension(sourcePdf) & "_" & g_JPGCreationCounter & ".Jpg")
@@ -334,7 +333,8 @@ Public Class clsITextSharpConversion
             pdfStreamTemp = Nothing
 
         Catch ex As Exception
-            ' Other failures return "" without setting intsucess.
+            ' Other failures also mark the file as not converted.
+            intsucess = 0
             Return ""
 
         End Try
@@ -361,8 +361,8 @@ Public Class clsITextSharpConversion
 
                     Dim obj As PdfObject = pdfStreamTemp.Get(PdfName.SUBTYPE)
 
-                    ' Any stream with a Subtype passes this check, not only images.
-                    If (Not obj Is Nothing) Then
+                    ' Only image streams are looked at; fonts, metadata and forms have other subtypes.
+                    If (Not obj Is Nothing) AndAlso (obj.ToString = PdfName.IMAGE.ToString) Then
 
                         Dim bytes() As Byte = Nothing
 
@@ -399,6 +399,8 @@ Public Class clsITextSharpConversion
 
                             obj = Nothing
                             bytes = Nothing
+                            pdfReader.Close()
+                            RandomObj.Close()
                             RandomObj = Nothing
                             pdfReader = Nothing
                             object1 = Nothing
@@ -417,6 +419,7 @@ Public Class clsITextSharpConversion
             Next
 
             pdfReader.Close()
+            RandomObj.Close()
 
             ' The Next button is shown only when PicBox1 holds an image.
             If PicBox1.Image Is Nothing Then
@@ -457,7 +460,7 @@ Public Class clsITextSharpConversion
                         prefaceDict.Put(PdfName.INFO, New iTextSharp.text.pdf.PdfString("sRGB IEC61966-2.1"))
                         prefaceDict.Put(PdfName.S, PdfName.GtsPdfa1)
                         ' The profile must be in the application folder. If it is missing, the
-                        ' exception is discarded below and the output file is left as created.
+                        ' exception is passed on to the caller.
                         Dim prefaceICCProfile As IccProfile = IccProfile.GetInstance(Application.StartupPath & "/AdobeRGB1998.icc")
                         Dim prefaceICCStream As New PdfICCBased(prefaceICCProfile)
 
@@ -475,12 +478,14 @@ Public Class clsITextSharpConversion
                             copy.AddPage(copy.GetImportedPage(reader, page))
                         Next
                         doc.Close()
+                        reader.Close()
 
                     End Using
                 End Using
             End Using
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
@@ -521,7 +526,7 @@ Public Class clsITextSharpConversion
         newBitmap.Save(ModSC.g_strScanCropPath(0) & "/BW_" & strFileName1 & ".Jpg", ImageFormat.Jpeg)
 
 
-        newBitmap.Dispose()
+        Return newBitmap
 
     End Function
 End Class

@@ -17,6 +17,11 @@ Public Class frmConversion
     End Sub
 
     Private Sub btnHexToImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHexToImage.Click
+        ' The restored file takes the name of the image picked with Image to Hex.
+        If Path.GetFileName(txtPath.Text) = "" Then
+            MessageBox.Show("Select an Image File first", "Alert", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+            Exit Sub
+        End If
         ' Detach and dispose the image shown before; the file behind it is rewritten below.
         Dim oldImage As Image = picBox.Image
         picBox.Image = Nothing

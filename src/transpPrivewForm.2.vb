@@ -41,6 +41,8 @@ Partial Public Class transpPrivewForm
             grap = Graphics.FromImage(bm_dest)
 
             grap.DrawImage(bm_source, 0, 0, bm_dest.Width + i, bm_dest.Height + i)
+            grap.Dispose()
+            bm_source.Dispose()
 
             PreviewPhotoPictureBox.Image = bm_dest
             tempCnt = True
@@ -60,7 +62,8 @@ Partial Public Class transpPrivewForm
                 cropY = e.Y
                 cropPenColor = Color.Red
                 ' A new pen is made on each press, so changes to cropPenSize take effect on the
-                ' next drag.
+                ' next drag. The previous one is released.
+                If cropPen IsNot Nothing Then cropPen.Dispose()
                 cropPen = New Pen(cropPenColor, cropPenSize)
                 cropPen.DashStyle = Drawing2D.DashStyle.Solid
                 Me.Cursor = Cursors.Cross
@@ -90,7 +93,9 @@ Partial Public Class transpPrivewForm
                         cropWidth = 244
                         cropHeight = 360
                     End If
-                    crobPictureBox.CreateGraphics.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    Using g As Graphics = crobPictureBox.CreateGraphics
+                        g.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    End Using
                 ElseIf (g_intPhotoSignButton = 2) Then
                     If (g_CropModeSelected = 1) Then
                         cropWidth = 528
@@ -98,7 +103,9 @@ Partial Public Class transpPrivewForm
                         cropWidth = 548
                         cropHeight = 164
                     End If
-                    crobPictureBox.CreateGraphics.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    Using g As Graphics = crobPictureBox.CreateGraphics
+                        g.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    End Using
                 End If
             End If
 
@@ -136,12 +143,13 @@ Partial Public Class transpPrivewForm
                 graphicsObj.PixelOffsetMode = PixelOffsetMode.HighQuality
                 graphicsObj.CompositingQuality = CompositingQuality.HighQuality
                 graphicsObj.DrawImage(bmSelectedArea, 0, 0, sourceRectangle, GraphicsUnit.Pixel)
+                graphicsObj.Dispose()
+                bmSelectedArea.Dispose()
 
                 If g_intPhotoSignButton = 1 Then
+                    ' The field keeps the photo crop too, as the source of the preview's resizing
+                    ' track bar; the next drag builds a new one.
                     PreviewPhotoPictureBox.Image = cropBitmap
-                    ' The preview box now holds the bitmap; clearing the field means the next drag
-                    ' builds a new one instead of reusing it.
-                    cropBitmap = Nothing
                 ElseIf g_intPhotoSignButton = 2 Then
                     ' A signature larger than 333 by 137 in either direction gets a fixed 333 by
                     ' 137 box; a smaller one gets a box matching the crop.
@@ -250,6 +258,7 @@ Partial Public Class transpPrivewForm
             ' The caller's image is disposed here and cannot be used after this call.
             imgTEMP.Dispose()
             gfxOrg.Dispose()
+            Return True
         Catch ex As Exception
         End Try
     End Function
@@ -280,13 +289,13 @@ Partial Public Class transpPrivewForm
 
                     Dim subtype As PdfObject = pdfStrem.Get(PdfName.SUBTYPE)
 
-                    If Not subtype Is Nothing Then
+                    If Not subtype Is Nothing AndAlso subtype.ToString = PdfName.IMAGE.ToString Then
 
                         fileBytes = PdfReader.GetStreamBytesRaw(DirectCast(pdfStrem, PRStream))
 
-                        ' Only streams whose first raw byte is 255 (0xFF, the first byte of a JPEG
-                        ' start marker) are decoded; any other stream that has a subtype ends the
-                        ' whole extraction with a warning.
+                        ' Only images whose first raw byte is 255 (0xFF, the first byte of a JPEG
+                        ' start marker) are decoded; any other image ends the whole extraction with
+                        ' a warning.
                         If (fileBytes(0) >= 255) Then
 
                             If (Not fileBytes Is Nothing) Then
@@ -294,7 +303,8 @@ Partial Public Class transpPrivewForm
                                 Try
                                     str = New MemoryStream(fileBytes)
                                     str.Position = 0
-                                    img = System.Drawing.Bitmap.FromStream(str)
+                                    ' A copy, which does not need the stream closed below.
+                                    img = New Bitmap(System.Drawing.Bitmap.FromStream(str))
                                     dpiX = img.HorizontalResolution
                                     dpiY = img.VerticalResolution
                                     ' The first image goes to the main crop box; every later one
@@ -316,6 +326,8 @@ Partial Public Class transpPrivewForm
                             End If
                         Else
                             MessageBox.Show("PDF File is not valid for Cropping.", "Error..", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                            reader.Close()
+                            raf.Close()
                             Exit Sub
                         End If
                     End If
@@ -325,6 +337,7 @@ Partial Public Class transpPrivewForm
             Next k
 
             reader.Close()
+            raf.Close()
 
 
             ' The page navigation controls are shown only when at least one image was loaded into
@@ -430,15 +443,17 @@ one:
 
         Dim files() As String
         files = Nothing
-        ' JPEG files are deleted only when a PDF for the same acknowledgement number exists; with
-        ' an empty number both patterns match every PDF and JPEG in the folder.
+        ' JPEG files are deleted only when a PDF for the same acknowledgement number exists, and
+        ' only those with the number as a whole "_" piece of the name, so an empty number deletes none.
         files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Pdf")
         If files.Length > 0 Then
             files = Nothing
             files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             For j As Integer = 0 To files.Length - 1
                 ' Files are deleted permanently and do not go to the recycle bin.
-                FileIO.FileSystem.DeleteFile(files(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(files(j)), "_"), txtAckNo.Text) >= 0 Then
+                    FileIO.FileSystem.DeleteFile(files(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                End If
             Next
         End If
 

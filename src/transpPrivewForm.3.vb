@@ -322,12 +322,12 @@ Partial Public Class transpPrivewForm
             intPdfLength = imgStrArr.Length
             lblPdfPageCounts.Text = intPdfLength
             Dim ArrayImageFormat() As String
-            ' The split runs over the full path, so the folder is part of the first piece. The
-            ' page path is rebuilt from the first match with the last piece replaced by the page
-            ' number. For .../PANFORMS/Form_123456789012345_1.Jpg this gives three pieces, and
-            ' page 2 becomes .../PANFORMS/Form_123456789012345_2.Jpg. An underscore anywhere in
-            ' the folder path adds a piece.
-            ArrayImageFormat = Split(imgStrArr(0), "_")
+            ' The split runs over the file name, and the folder is put back in front of the first
+            ' piece. The page path is rebuilt from the first match with the last piece replaced by
+            ' the page number. For .../PANFORMS/Form_123456789012345_1.Jpg this gives three
+            ' pieces, and page 2 becomes .../PANFORMS/Form_123456789012345_2.Jpg.
+            ArrayImageFormat = Split(Path.GetFileName(imgStrArr(0)), "_")
+            ArrayImageFormat(0) = Path.GetDirectoryName(imgStrArr(0)) & "/" & ArrayImageFormat(0)
 
             ' The counter is advanced before the bounds check. Past the end, the last page is
             ' reloaded and the counter is set back to the page count, so after this click it never
@@ -388,7 +388,8 @@ Partial Public Class transpPrivewForm
                 cropX = e.X
                 cropY = e.Y
                 ' A new pen is made on each press from the public colour and size, so changes to
-                ' cropPenColor or cropPenSize apply from the next drag.
+                ' cropPenColor or cropPenSize apply from the next drag. The previous one is released.
+                If cropPen IsNot Nothing Then cropPen.Dispose()
                 cropPen = New Pen(cropPenColor, cropPenSize)
                 cropPen.DashStyle = Drawing2D.DashStyle.Solid
                 Me.Cursor = Cursors.Cross
@@ -421,13 +422,17 @@ Partial Public Class transpPrivewForm
                         cropWidth = 208
                         cropHeight = 208
                     End If
-                    crobPictureBox.CreateGraphics().DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    Using gBox As Graphics = crobPictureBox.CreateGraphics()
+                        gBox.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    End Using
                 ElseIf g_intPhotoSignButton = 2 Then
                     If g_CropModeSelected = 1 Then
                         cropWidth = 816
                         cropHeight = 132
                     End If
-                    crobPictureBox.CreateGraphics().DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    Using gBox As Graphics = crobPictureBox.CreateGraphics()
+                        gBox.DrawRectangle(cropPen, cropX, cropY, cropWidth, cropHeight)
+                    End Using
 
                 End If
 
@@ -468,6 +473,8 @@ Partial Public Class transpPrivewForm
                 g.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
                 g.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
                 g.DrawImage(bmImage, 0, 0, rect, GraphicsUnit.Pixel)
+                g.Dispose()
+                bmImage.Dispose()
 
                 If g_intPhotoSignButton = 1 Then
                     PreviewPhotoPictureBox.Image = cropBitmap

@@ -171,12 +171,14 @@ Partial Public Class transpPrivewForm
 
             Try
                 Dim matchedFiles As String() = Nothing
-                ' The pattern matches the acknowledgement number anywhere in the name. For
-                ' example, "345" also matches "12345_a.Jpg". The loop variable is the Short field
-                ' i.
+                ' The pattern matches the acknowledgement number anywhere in the name, so only
+                ' names that have it as a whole "_" piece are deleted: "345" does not delete
+                ' "12345_1.Jpg". The loop variable is the Short field i.
                 matchedFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
                 For i = 0 To matchedFiles.Length - 1
-                    FileIO.FileSystem.DeleteFile(matchedFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(matchedFiles(i)), "_"), txtAckNo.Text) >= 0 Then
+                        FileIO.FileSystem.DeleteFile(matchedFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    End If
                 Next
 
 

@@ -7,7 +7,7 @@ Partial Public Class transpPrivewForm
     ''' <summary>
     ''' Checks the file name, moves bad scans to REJECTED_FORMS and sends good ones to cropping.
     ''' intSucessFlag is set to 0 on every rejection. Otherwise the converters and
-    ''' CheckFileProperties set it. Every exception is swallowed, so the caller only sees the flag.
+    ''' CheckFileProperties set it. An exception while handling the file is shown and sets it to 0.
     ''' </summary>
     Public Sub BulkCropping(ByVal strSourceFile As String, ByVal strFileName As String, ByRef intSucessFlag As Integer)
         Try
@@ -27,8 +27,8 @@ Partial Public Class transpPrivewForm
             strsourceFileWithouExt1 = Path.GetFileNameWithoutExtension(strSourceFile)
             strPrefix = Split(strsourceFileWithouExt1, "_")
             g_MarkImageforRejection = strSourceFile
-            ' An exception in this block, such as a failed copy or a non-numeric counter label, is
-            ' swallowed. Processing then continues at the extension checks with the same file.
+            ' An exception in this block, such as a failed copy or a non-numeric counter label,
+            ' ends the processing of this file, which stays where it is.
             Try
                 ' Only two name shapes are accepted. One is 20 characters: "FORM" (any case), one
                 ' separator character at position 5 that is never checked, then 15 numeric
@@ -97,7 +97,7 @@ Partial Public Class transpPrivewForm
                     Exit Sub
                 End If
             Catch ex As Exception
-
+                Exit Sub
             End Try
             ' Kept in a field so btnOK_Click can delete this source when the acknowledgement
             ' number does not match.
@@ -131,7 +131,7 @@ Partial Public Class transpPrivewForm
                 ' counted as rejected, but it is not moved.
                 If strSourceImagePath = "" Or strSourceImagePath Is Nothing Then
                     strListFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
-                    gLblFilesProcessed.Text = strListFiles.Length
+                    glblTotalFiles.Text = strListFiles.Length
                     gLblFilesRejected.Text = gLblFilesRejected.Text + 1
                     strListFiles = Nothing
                     Exit Sub
@@ -270,7 +270,8 @@ Partial Public Class transpPrivewForm
             End If
 
         Catch ex As Exception
-
+            intSucessFlag = 0
+            MessageBox.Show("This file could not be processed : " & strSourceFile & vbNewLine & vbNewLine & ex.Message, "Error..", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
@@ -343,13 +344,15 @@ Partial Public Class transpPrivewForm
         Next i
         ' Contains is case-sensitive, and UCase acts on its True/False result, not on the name.
         ' "photo" in lower case does not match.
+        ' The rewrite goes to a .tmp file: a .JPG name would be the save path itself where letter
+        ' case is ignored, and the copy below onto itself would throw.
         If UCase(strFileNm.Contains("Photo")) Then
-            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Photo.JPG"
+            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Photo.tmp"
             ' The bytes are already in memory, so the source can go before the rewrite. If the
             ' rewrite then fails, the crop no longer exists on disk.
             FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         ElseIf UCase(strFileNm.Contains("Sig")) Then
-            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Sig.JPG"
+            Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Sig.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         End If
 
@@ -369,7 +372,7 @@ Partial Public Class transpPrivewForm
     Public Function ConvertImageFiletoBytes(ByVal ImageFilePath As String) As Byte()
         Dim _ImageBytes As Byte() = Nothing
         If String.IsNullOrEmpty(ImageFilePath) Then
-            Throw New ArgumentNullException("Image File Name Cannot be Null or Empty", "ImageFilePath")
+            Throw New ArgumentNullException("ImageFilePath", "Image File Name Cannot be Null or Empty")
         End If
         Try
             Dim _FileInfo As New System.IO.FileInfo(ImageFilePath)

@@ -53,24 +53,28 @@ Partial Public Class transpPrivewForm
             lblPage.Visible = False
             lblOf.Visible = False
 
+            Dim blnRejectCopied As Boolean = False
             Try
                 ' The last argument overwrites any earlier rejected file with the same name in
                 ' REJECTED_FORMS.
                 My.Computer.FileSystem.CopyFile(strFileGetName, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strFileName, True)
+                blnRejectCopied = True
             Catch Exp As Exception
 
             End Try
             Try
                 Dim strDirListGlobal() As String
                 strDirListGlobal = Nothing
-                ' txtAckNo.Text changes only when a file is accepted, so this deletes the JPGs
-                ' that match the acknowledgement number last shown. If the box is empty, the
-                ' pattern becomes "**.Jpg" and matches every JPG in PANFORMS.
-                strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
+                ' Deletes the page images of the rejected file: the JPGs that have its
+                ' acknowledgement number as a whole "_" piece of the name. txtAckNo.Text still
+                ' holds the number of the last accepted form, or nothing.
+                strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & strFilewithoutExtn & "*.Jpg")
 
                 Dim i As Integer
                 For i = 0 To strDirListGlobal.Length - 1
-                    FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strDirListGlobal(i)), "_"), strFilewithoutExtn) >= 0 Then
+                        FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                    End If
                 Next
             Catch Exp As Exception
 
@@ -83,9 +87,9 @@ Partial Public Class transpPrivewForm
             crobPictureBox1.Image = Nothing
             Try
 
-                ' Only PDF and TIFF sources are removed after the copy. A rejected JPG source
-                ' stays where it is.
-                If UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF" Then
+                ' Only PDF and TIFF sources are removed, and only once copied. A rejected JPG
+                ' source stays where it is.
+                If blnRejectCopied AndAlso (UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF") Then
                     FileIO.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                 End If
             Catch expReject As Exception
@@ -114,8 +118,10 @@ Partial Public Class transpPrivewForm
                 Dim strFileName As String
                 strFileGetName = strSourceFile
                 strFileName = System.IO.Path.GetFileName(strFileGetName)
+                Dim blnRejectCopied As Boolean = False
                 Try
                     System.IO.File.Copy(strFileGetName, g_strScanCropPath(0) & "/REJECTED_FORMS/" & strFileName, True)
+                    blnRejectCopied = True
                 Catch Exp As Exception
 
                 End Try
@@ -123,11 +129,13 @@ Partial Public Class transpPrivewForm
                 Try
                     Dim strDirListGlobal() As String
                     strDirListGlobal = Nothing
-                    strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
+                    strDirListGlobal = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & strFilewithoutExtn & "*.Jpg")
 
                     Dim i As Integer
                     For i = 0 To strDirListGlobal.Length - 1
-                        FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strDirListGlobal(i)), "_"), strFilewithoutExtn) >= 0 Then
+                            FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        End If
                     Next
                 Catch Exp As Exception
 
@@ -136,7 +144,7 @@ Partial Public Class transpPrivewForm
                 crobPictureBox1.Image = Nothing
                 Try
 
-                    If UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF" Then
+                    If blnRejectCopied AndAlso (UCase(strExtension) = ".PDF" Or UCase(strExtension) = ".TIF" Or UCase(strExtension) = ".TIFF") Then
                         FileIO.FileSystem.DeleteFile(strFileGetName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     End If
                     ' intsucess is set to 0 again below, so it ends at 0 even if the delete
@@ -181,6 +189,8 @@ Partial Public Class transpPrivewForm
                 ' The first accepted page fills crobPictureBox and the second fills
                 ' crobPictureBox1. If both boxes already hold images, neither is replaced. Each box
                 ' gets a copy, which does not need the stream closed below (and paints under Mono).
+                ' The second decode reads the stream from its start again.
+                fs.Position = 0
                 If crobPictureBox.Image Is Nothing Then
 
                     crobPictureBox.Image = New Bitmap(Image.FromStream(fs))
@@ -202,6 +212,7 @@ Partial Public Class transpPrivewForm
                     End If
 
                 End If
+                fs.Close()
                 If Not crobPictureBox.Image Is Nothing Then
                     Dim list As New ArrayList
                     Dim currentTime As DateTime = DateTime.Now

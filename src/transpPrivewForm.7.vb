@@ -12,6 +12,7 @@ Partial Public Class transpPrivewForm
             Dim bm As New Bitmap(img, img.Width * size.Width, img.Height * size.Height)
             Dim graphic1 As Graphics = Graphics.FromImage(DirectCast(bm, Image))
             graphic1.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
+            graphic1.Dispose()
             Return bm
 
         Catch ex As Exception
@@ -29,8 +30,16 @@ Partial Public Class transpPrivewForm
         ' A value of 0 would ask for a zero-width bitmap, which GDI+ rejects.
         If resizingTrackBar.Value > 0 Then
             Dim pic As New PictureBox
-            ' The source is always crobPictureBox.Image, whichever box is passed in.
-            PicBox.Image = PictureBoxZoom(crobPictureBox.Image, New Size(resizingTrackBar.Value, resizingTrackBar.Value))
+            ' The source is always the unzoomed crobPictureBox image, whichever box is passed in:
+            ' the box's Tag holds the last zoom, and any other image there is a newly loaded page.
+            If crobPictureBox.Image IsNot crobPictureBox.Tag Then g_PictureBox1Image = crobPictureBox.Image
+            Dim imgZoomed As Image = PictureBoxZoom(g_PictureBox1Image, New Size(resizingTrackBar.Value, resizingTrackBar.Value))
+            ' A zoom that fails leaves the shown image as it is.
+            If imgZoomed IsNot Nothing Then
+                If PicBox.Image IsNot g_PictureBox1Image AndAlso PicBox.Image IsNot Nothing Then PicBox.Image.Dispose()
+                PicBox.Image = imgZoomed
+                crobPictureBox.Tag = imgZoomed
+            End If
         End If
     End Sub
 
@@ -104,6 +113,7 @@ Partial Public Class transpPrivewForm
         grDest.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
         grDest.DrawImage(SourceFilename, 0, 0, SourceWidth, SourceHeight)
+        grDest.Dispose()
         ' Image.FromFile keeps the source locked until it is disposed. Releasing it here, before
         ' the save, matters when the destination is the source file itself.
         SourceFilename.Dispose()
@@ -188,9 +198,10 @@ Partial Public Class transpPrivewForm
             strdir = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             Dim intTot As Integer = strdir.Length
 
-            ' The whole path is split on "_", so underscores in folder names change the count.
+            ' The file name is split on "_" and its folder put back in front of the first part.
             ' Three parts rebuilds as A_B_N.jpg; any other count rebuilds as first part + "_" + N.
-            arrfileN = Split(strdir(0), "_")
+            arrfileN = Split(Path.GetFileName(strdir(0)), "_")
+            arrfileN(0) = Path.GetDirectoryName(strdir(0)) & "/" & arrfileN(0)
 
             ' intNextPDFBtnPressed is the 1-based page shown. Stepping back from page 1 gives 0,
             ' which is clamped to 1 and reloads the first page.
@@ -306,9 +317,11 @@ Partial Public Class transpPrivewForm
                 PreviewPhotoPictureBox.Image = Nothing
                 PreviewSignPictureBox.Image = Nothing
 
+                Dim blnRejectCopied As Boolean = False
                 Try
-                    ' A failed copy is ignored, and the source may still be deleted below.
+                    ' A failed copy is ignored, and then the source is not deleted below.
                     My.Computer.FileSystem.CopyFile(strImgPath, g_strScanCropPath(0) & "/REJECTED_FORMS/" & fNameRej, True)
+                    blnRejectCopied = True
                 Catch ex As Exception
                 End Try
 
@@ -319,12 +332,14 @@ Partial Public Class transpPrivewForm
                     Dim strFiles() As String
                     strFiles = Nothing
 
-                    ' An empty acknowledgement number makes this pattern match every JPG in
-                    ' PANFORMS, and all of them are deleted.
+                    ' Only the JPGs that have the acknowledgement number as a whole "_" piece of
+                    ' the name are deleted; an empty number deletes none.
                     strFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
 
                     For i As Integer = 0 To strFiles.Length - 1
-                        FileIO.FileSystem.DeleteFile(strFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strFiles(i)), "_"), txtAckNo.Text) >= 0 Then
+                            FileIO.FileSystem.DeleteFile(strFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                        End If
                     Next
 
                 Catch ex As Exception
@@ -338,10 +353,10 @@ Partial Public Class transpPrivewForm
                 Try
 
 
-                    ' Only PDF and TIFF sources are deleted. A source with any other extension
-                    ' stays in place after the copy.
-                    If UCase(fExtension) = ".PDF" Or UCase(fExtension) = ".TIF" _
-                        Or UCase(fExtension) = ".TIFF" Then
+                    ' Only PDF and TIFF sources are deleted, once copied. A source with any other
+                    ' extension stays in place after the copy.
+                    If blnRejectCopied AndAlso (UCase(fExtension) = ".PDF" Or UCase(fExtension) = ".TIF" _
+                        Or UCase(fExtension) = ".TIFF") Then
                         FileIO.FileSystem.DeleteFile(strImgPath, _
                              FileIO.UIOption.OnlyErrorDialogs, _
                              FileIO.RecycleOption.DeletePermanently)
@@ -540,6 +555,8 @@ Partial Public Class transpPrivewForm
                 End Using
             Next
 
+            ' Releases the source file, which a rejection later deletes.
+            Input.Dispose()
             intSucessResult = 1
             Return g_strScanCropPath(0) & "/PANFORMS/" & FileName & "_1.Jpg"
 
@@ -571,9 +588,9 @@ Partial Public Class transpPrivewForm
             Dim strFiles() As String
             strFiles = Nothing
 
-            ' The processed count is set to the number of files now in PANFORMS, not incremented.
+            ' The total is recounted from the files now in PANFORMS.
             strFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*.*")
-            gLblFilesProcessed.Text = strFiles.Length
+            glblTotalFiles.Text = strFiles.Length
 
             gLblFilesRejected.Text = gLblFilesRejected.Text + 1
 

@@ -15,6 +15,9 @@ Namespace ScanCropImageWebService
             Return "File " & fileName & " uploaded (" & f.Length & " bytes)"
         End Function
 
+        Public Sub Close()
+        End Sub
+
     End Class
 
 End Namespace

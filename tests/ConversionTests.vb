@@ -63,22 +63,24 @@ Public Class ConversionTests
 
     <Test>
     Public Sub SplitPdfWritesOneFilePerPage()
-        Dim pdf As String = MakePdf(Path.Combine(source, "Scan.Pdf"), Jpeg("a.jpg", 120, 80), Jpeg("b.jpg", 90, 60))
+        Dim pdf As String = MakePdf(Path.Combine(source, "Scan.pdf"), Jpeg("a.jpg", 120, 80), Jpeg("b.jpg", 90, 60))
         converter.SplitePDF(pdf)
-        Assert.That(Pages(Path.Combine(source, "Scan_1.Pdf")), [Is].EqualTo(1))
-        Assert.That(Pages(Path.Combine(source, "Scan_2.Pdf")), [Is].EqualTo(1))
-        Dim reader As New PdfReader(Path.Combine(source, "Scan_2.Pdf"))
+        Assert.That(Pages(Path.Combine(source, "Scan_1.pdf")), [Is].EqualTo(1))
+        Assert.That(Pages(Path.Combine(source, "Scan_2.pdf")), [Is].EqualTo(1))
+        Dim reader As New PdfReader(Path.Combine(source, "Scan_2.pdf"))
         Assert.That(reader.GetPageSize(1).Width, [Is].EqualTo(90))
         reader.Close()
     End Sub
 
     <Test>
-    Public Sub ImageToPdfWritesAPdfBesideTheImage()
-        converter.ConvertImageToPdf(Jpeg("123456789012345.jpg", 120, 80), "ignored.pdf")
-        Dim reader As New PdfReader(Path.Combine(source, "123456789012345.pdf"))
+    Public Sub ImageToPdfWritesTheGivenDestination()
+        Dim destination As String = Path.Combine(base, "ACCEPTED_FORMS", "Form_123456789012345.pdf")
+        converter.ConvertImageToPdf(Jpeg("123456789012345.jpg", 120, 80), destination)
+        Dim reader As New PdfReader(destination)
         Assert.That(reader.NumberOfPages, [Is].EqualTo(1))
         Assert.That(reader.GetPageSize(1).Width, [Is].EqualTo(120))
         reader.Close()
+        Assert.That(File.Exists(Path.Combine(source, "123456789012345.pdf")), [Is].False)
     End Sub
 
     <Test>
@@ -123,12 +125,18 @@ Public Class ConversionTests
         Dim output As String = Path.Combine(base, "SCANNED_PDF", "Form_123456789012345.Pdf")
         Assert.That(Pages(output), [Is].EqualTo(2))
         Assert.That(File.ReadAllText(output), Does.Contain("GTS_PDFA1"))
+
+        ' A PDF that cannot be read is reported to the caller.
+        File.WriteAllText(pdf, "%PDF-1.4 this is not a PDF")
+        Assert.That(Sub() converter.ConvertPDFtoPDFA(pdf), Throws.Exception)
     End Sub
 
     <Test>
     Public Sub GrayscaleCopyIsSavedInTheBaseFolder()
         Using colour As New Bitmap(Jpeg("face.png", 40, 20))
-            converter.ConvertToGrayscale(colour, "face.png")
+            Using returned As Bitmap = converter.ConvertToGrayscale(colour, "face.png")
+                Assert.That(returned.Size, [Is].EqualTo(New Size(40, 20)))
+            End Using
         End Using
         Using grey As New Bitmap(Path.Combine(base, "BW_face.Jpg"))
             Assert.That(grey.Size, [Is].EqualTo(New Size(40, 20)))
@@ -159,6 +167,15 @@ Public Class ConversionTests
         Assert.That(Shown.Last(), [Is].EqualTo("Alert|Image is Tampered"))
         Assert.That(CType(Field(frm, "picBox"), PictureBox).Image, [Is].Null)
         frm.Close()
+
+        ' Hex to Image before any image was picked has no file name to restore to.
+        frm = New frmConversion
+        frm.Show()
+        CType(Field(frm, "txtHexString"), TextBox).Text = hex
+        Answer(DialogResult.OK)
+        Click(frm, "btnHexToImage_Click")
+        Assert.That(Shown.Last(), [Is].EqualTo("Alert|Select an Image File first"))
+        frm.Close()
     End Sub
 
     <Test>
@@ -171,15 +188,21 @@ Public Class ConversionTests
         Click(frm, "btnPdfToImage_Click")
         ChooseFile(one)
         Click(frm, "btnPdfToImage_Click")
+        Dim original() As Byte = File.ReadAllBytes(two)
         ChooseFile(two)
         Click(frm, "btnPDFtoPDFA_Click")
+        ' A cancelled file dialog converts nothing.
+        Click(frm, "btnPDFtoPDFA_Click")
+        Click(frm, "btnPdfToImage_Click")
+        Click(frm, "btnImageToPDF_Click")
 
         Assert.That(Directory.GetFiles(source, "*_Page_*.jpg").Select(Function(f) Path.GetFileName(f)), [Is].EquivalentTo({"two_Page_01.jpg", "two_Page_02.jpg"}))
         Using page As New Bitmap(Path.Combine(source, "one.jpg"))
             Assert.That(page.Size, [Is].EqualTo(New Size(120, 80)))
         End Using
-        Assert.That(Pages(two), [Is].EqualTo(2))
-        Assert.That(Shown.Count, [Is].EqualTo(3))
+        Assert.That(File.ReadAllBytes(two), [Is].EqualTo(original))
+        Assert.That(Pages(Path.Combine(source, "two_PDFA.pdf")), [Is].EqualTo(2))
+        Assert.That(Shown.Count, [Is].EqualTo(6))
         frm.Close()
     End Sub
 

@@ -166,6 +166,10 @@ Public Class CropModuleTests
         Dim photo As Bitmap = Ctl(Of PictureBox)("PreviewPhotoPictureBox").Image
         Assert.That(photo.Size, [Is].EqualTo(New Size(60, 80)))
         Assert.That(photo.GetPixel(30, 40).R, [Is].InRange(CInt(CType(PageImage(), Bitmap).GetPixel(130, 90).R) - 8, CInt(CType(PageImage(), Bitmap).GetPixel(130, 90).R) + 8))
+        ' The resizing track bar enlarges the photo crop.
+        Ctl(Of TrackBar)("resizingTrackBar").Value = 2
+        Click(crop, "resizingTrackBar_ValueChanged")
+        Assert.That(Ctl(Of PictureBox)("PreviewPhotoPictureBox").Image.Size, [Is].EqualTo(New Size(120, 160)))
 
         Click(crop, "btnCropSign_Click")
         Drag("crobPictureBox", 10, 300, 410, 350)
@@ -193,6 +197,10 @@ Public Class CropModuleTests
         Ctl(Of TrackBar)("resizingTrackBar").Value = 2
         Click(crop, "resizingTrackBar_Scroll")
         Assert.That(PageImage().Size, [Is].EqualTo(New Size(240, 180)))
+        ' Each value zooms the page as loaded, not the last zoom.
+        Ctl(Of TrackBar)("resizingTrackBar").Value = 3
+        Click(crop, "resizingTrackBar_Scroll")
+        Assert.That(PageImage().Size, [Is].EqualTo(New Size(360, 270)))
     End Sub
 
     <Test>
@@ -250,6 +258,7 @@ Public Class CropModuleTests
         Assert.That(Directory.GetFiles(Path.Combine(base, "000042", "000042_PHOTO")).Length, [Is].EqualTo(1))
         Assert.That(Ctl(Of Label)("gLblFilesProcessed").Text, [Is].EqualTo("1"))
         Assert.That(Shown, [Is].EqualTo({"Save Cropped Image|Cropped Image(s) Saved", "Alert.. Bulk Cropping Count|Total Bulk Cropping Done : 1"}))
+        Assert.That(crop.SavePhoto(New Bitmap(20, 20), Path.Combine(source, "resized.Jpg"), 10, 10), [Is].True)
     End Sub
 
     <Test>
@@ -274,6 +283,68 @@ Public Class CropModuleTests
         Assert.That(PageImage(), [Is].Not.Null)
         Assert.That(Ctl(Of TextBox)("txtAckNo").Text, [Is].EqualTo(Ack))
         Assert.That(Shown, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub AFileThatCannotBeCopiedToRejectedStaysWhereItIs()
+        ' A folder of the same name in REJECTED_FORMS stands for a file there that cannot be replaced.
+        Dim pdf As String = MakePdf(Path.Combine(source, "Form_" & Ack & ".pdf"), Jpeg(source, "a.jpg", 120, 90, 150))
+        Directory.CreateDirectory(Path.Combine(base, "REJECTED_FORMS", "Form_" & Ack & ".pdf"))
+        Browse(pdf, DialogResult.OK)
+        Assert.That(Shown.Last(), Does.StartWith("Alert..Image DPI|"))
+        Assert.That(IO.File.Exists(pdf), "low DPI")
+
+        IO.File.Delete(pdf)
+        MakePdf(pdf, Jpeg(source, "b.jpg", 120, 90, 300))
+        Browse(pdf)
+        Answer(DialogResult.Yes)
+        Answer(DialogResult.OK)
+        Click(crop, "btnRejectFile_Click")
+        Assert.That(IO.File.Exists(pdf), "Reject")
+
+        Dim badName As String = Jpeg(Path.Combine(base, "PANFORMS"), "scan.jpg", 40, 30, 200)
+        Directory.CreateDirectory(Path.Combine(base, "REJECTED_FORMS", "scan.jpg"))
+        Answer(DialogResult.OK)
+        Answer(DialogResult.OK)
+        Click(crop, "btnBulkCrop_Click")
+        Assert.That(Shown.Last(), [Is].EqualTo("Alert.. Bulk Cropping Count|Total Bulk Cropping Done : 0"))
+        Assert.That(PageImage(), [Is].Null)
+        Assert.That(IO.File.Exists(badName))
+    End Sub
+
+    <Test>
+    Public Sub OtherFormsPagesAreKeptWhenTheAckNoIsEmpty()
+        ' The operator empties Ack No, then saves the form shown.
+        Jpeg(Path.Combine(base, "PANFORMS"), Ack & ".jpg", 700, 500, 200)
+        Ctl(Of TextBox)("txtBatch").Text = "42"
+        Click(crop, "btnBulkCrop_Click")
+        Dim pending As String = Jpeg(Path.Combine(base, "PANFORMS"), "222222222222222.Jpg", 40, 30, 200)
+        Click(crop, "btnCropPhoto_Click")
+        Drag("crobPictureBox", 100, 50, 250, 250)
+        Click(crop, "btnCropSign_Click")
+        Drag("crobPictureBox", 10, 300, 300, 380)
+        Ctl(Of TextBox)("txtAckNo").Text = ""
+        Answer(DialogResult.OK)
+        Click(crop, "cropSaveBtn_Click")
+        Assert.That(IO.File.Exists(pending), "Save")
+
+        ' ... or Clear All while a PDF waits in PANFORMS.
+        Ctl(Of TextBox)("txtAckNo").Text = ""
+        IO.File.WriteAllText(Path.Combine(base, "PANFORMS", "333333333333333.Pdf"), "x")
+        Click(crop, "cropCancelBtn1_Click")
+        Assert.That(IO.File.Exists(pending), "Clear All")
+        IO.File.Delete(Path.Combine(base, "PANFORMS", "333333333333333.Pdf"))
+
+        ' A file rejected while Ack No is still empty.
+        Browse(Jpeg(source, "111111111111111.jpg", 40, 30, 72), DialogResult.OK)
+        Assert.That(IO.File.Exists(pending), "reject")
+
+        ' The operator empties Ack No, then rejects the form shown.
+        Browse(MakePdf(Path.Combine(source, "Form_" & Ack & ".pdf"), Jpeg(source, "a.jpg", 120, 90, 300)))
+        Ctl(Of TextBox)("txtAckNo").Text = ""
+        Answer(DialogResult.Yes)
+        Click(crop, "btnRejectFile_Click")
+        Assert.That(IO.File.Exists(pending), "Reject")
     End Sub
 
     <Test>

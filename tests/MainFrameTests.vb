@@ -128,6 +128,44 @@ Public Class MainFrameTests
     End Sub
 
     <Test>
+    Public Sub SaveWritesBothCropsWithTheTrailerAndRefusesAnIncompleteAckNo()
+        Dim base As String = g_strScanCropPath(0)
+        Const Ack As String = "123456789012345"
+        Dim txtBatch As TextBox = Field(frm, "txtBatch"), txtAckNo As TextBox = Field(frm, "txtAckNo")
+        Dim photoBox As PictureBox = Field(frm, "ScannerPreviewPhotoPictureBox"), signBox As PictureBox = Field(frm, "ScannerPreviewSignPictureBox")
+        Dim crops = Sub()
+                        photoBox.Image = New Bitmap(MakeImage(Path.Combine(base, "p.png"), 60, 80, 300))
+                        signBox.Image = New Bitmap(MakeImage(Path.Combine(base, "s.png"), 90, 30, 300))
+                    End Sub
+        txtBatch.Text = "000042"
+        g_XDPI = 300 : g_YDPI = 300
+
+        ' After a save the ack number is empty, and a trailer without its 15 digits would be corrupt.
+        crops()
+        txtAckNo.Text = ""
+        Answer(DialogResult.OK)
+        Click(frm, "cropSaveBtn_Click")
+        Assert.That(Shown.Last(), [Is].EqualTo("Save Cropped Image|Please enter valid 15 digits Acknowledgement No from PAN Receipt"))
+        Assert.That(Directory.GetFiles(Path.Combine(base, "000042", "000042_PHOTO")), [Is].Empty)
+
+        txtAckNo.Text = Ack
+        Answer(DialogResult.OK)
+        Click(frm, "cropSaveBtn_Click")
+        Assert.That(Shown.Last(), [Is].EqualTo("Save Cropped Image|Cropped Image Saved"))
+        For Each saved As String In {Path.Combine(base, "000042", "000042_PHOTO", Ack & "_Photo.Jpg"), Path.Combine(base, "000042", "000042_SIG", Ack & "_Sig.Jpg")}
+            Dim bytes() As Byte = File.ReadAllBytes(saved)
+            Assert.That(bytes.Skip(bytes.Length - 19).Take(4), [Is].EqualTo({8, 0, 15, 0}), saved)
+            Assert.That(Text.Encoding.ASCII.GetString(bytes, bytes.Length - 15, 15), [Is].EqualTo(Ack), saved)
+            Assert.That(Directory.GetFiles(Path.GetDirectoryName(saved)).Length, [Is].EqualTo(1), saved)
+        Next
+    End Sub
+
+    <Test>
+    Public Sub AUsbDiskWithoutPartitionsHasNoDriveLetter()
+        Assert.That(CallPrivate(frm, "GetDriveLetterFromDisk", "\\.\PHYSICALDRIVE1"), [Is].EqualTo(""))
+    End Sub
+
+    <Test>
     Public Sub UploadStoresASmallFileAndRefusesOneOfFourMegabytes()
         Dim uploads As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, ConfigurationManager.AppSettings("UploadFolder"))
         Dim small As String = Path.Combine(Path.GetTempPath(), "small_upload.bin")

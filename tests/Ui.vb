@@ -101,7 +101,8 @@ Public Module Ui
 
     ''' <summary>A fresh base folder for ScanCropPath's field 0, with the folders MainFrame makes.</summary>
     Public Function NewBase() As String
-        Dim base As String = Path.Combine(Path.GetTempPath(), "DetectImageNewTests", Guid.NewGuid().ToString("N"))
+        ' An underscore in the folder path, as in "D:/Scan_Crop", must not upset the page names.
+        Dim base As String = Path.Combine(Path.GetTempPath(), "DetectImageNew_Tests", Guid.NewGuid().ToString("N"))
         For Each folder As String In {"REJECTED_FORMS", "ACCEPTED_FORMS", "SCANNED_PDF", "PANFORMS"}
             Directory.CreateDirectory(Path.Combine(base, folder))
         Next
@@ -125,11 +126,11 @@ Public Module Ui
         Return path
     End Function
 
-    ''' <summary>Writes a PDF with one page per JPEG, each page the size of its image.</summary>
+    ''' <summary>Writes a PDF with one page per JPEG, each page the size of its image, and XMP metadata.</summary>
     Public Function MakePdf(ByVal path As String, ParamArray jpegs() As String) As String
         Dim doc As New iTextSharp.text.Document()
         Using fs As New FileStream(path, FileMode.Create)
-            iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
+            Dim writer As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, fs)
             For Each jpeg As String In jpegs
                 Dim picture As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(jpeg)
                 picture.SetAbsolutePosition(0, 0)
@@ -138,6 +139,7 @@ Public Module Ui
                 If doc.IsOpen() Then doc.NewPage() Else doc.Open()
                 doc.Add(picture)
             Next
+            writer.CreateXmpMetadata()
             doc.Close()
         End Using
         Return path

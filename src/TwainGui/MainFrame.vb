@@ -212,7 +212,10 @@ Public Class MainFrame
         ' WMI polls every 10 seconds for disk drive creation and deletion events.
         Dim key As String = "SELECT * FROM __InstanceOperationEvent WITHIN 10 WHERE TargetInstance ISA ""Win32_DiskDrive"""
 
-        ' Assigning the WithEvents field moves the Arrived handler onto the new watcher.
+        ' Assigning the WithEvents field moves the Arrived handler onto the new watcher, so the
+        ' earlier one is stopped and released first.
+        m_MediaConnectWatcher.Stop()
+        m_MediaConnectWatcher.Dispose()
         Me.m_MediaConnectWatcher = New System.Management.ManagementEventWatcher(key)
         m_MediaConnectWatcher.Start()
     End Sub
@@ -250,7 +253,8 @@ Public Class MainFrame
     ''' for example "E:,F:".
     ''' </summary>
     Private Function GetDriveLetterFromDisk(ByVal Name As String) As String
-        Dim DriveLetter As String
+        ' Empty, not Nothing, for a disk that has no partition or logical disk yet.
+        Dim DriveLetter As String = ""
 
 
         ' WQL string literals need doubled backslashes, so "\\.\PHYSICALDRIVE1" becomes
@@ -294,8 +298,8 @@ Public Class MainFrame
 
     ''' <summary>
     ''' Stretches src onto a new w x h bitmap and saves it as JPEG at quality 60 with the
-    ''' g_XDPI/g_YDPI resolution, then disposes src. The return value is never assigned, so it is
-    ''' always False, and errors are caught without notice.
+    ''' g_XDPI/g_YDPI resolution, then disposes src. Returns True once saved; errors are caught
+    ''' and give False.
     ''' </summary>
     Function SavePhoto(ByVal src As Image, ByVal dest As String, ByVal w As Integer, ByVal h As Integer) As Boolean
 
@@ -336,8 +340,10 @@ Public Class MainFrame
             bmpnew.SetResolution(g_XDPI, g_YDPI)
             bmpnew.Save(dest, jgpEncoder, myEncoderParameters)
 
+            gr.Dispose()
             bmpnew.Dispose()
             bm.Dispose()
+            Return True
 
         Catch ex As Exception
         End Try
@@ -368,6 +374,10 @@ Public Class MainFrame
         Dim psi As clsFileUpload = New clsFileUpload
         If txtBatch.Text = "" Then
             MessageBox.Show("Enter Batch", "Alert... Batch", MessageBoxButtons.OK, MessageBoxIcon.Information)
+
+        ElseIf Len(txtAckNo.Text) <> 15 Then
+            ' The checksum trailer that ModifyHexString rebuilds holds exactly 15 ack digits.
+            MessageBox.Show("Please enter valid 15 digits Acknowledgement No from PAN Receipt", "Save Cropped Image", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         Else
             Dim FNm As String = System.IO.Path.GetFileName(g_strAcceptedFile)
@@ -463,10 +473,11 @@ Public Class MainFrame
                 txtAckNo.Text = ""
 
             Catch ex As Exception
-                MessageBox.Show("Cropped Image Saved", "Save Cropped Image", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                ' The crops may already be disposed, so they are cleared; the ack number stays for
+                ' the next try.
+                MessageBox.Show("Cropped Image is not Saved : " & ex.Message, "Save Cropped Image", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 ScannerPreviewPhotoPictureBox.Image = Nothing
                 ScannerPreviewSignPictureBox.Image = Nothing
-                txtAckNo.Text = ""
 
                 ' End  of Try Counter
 
@@ -590,6 +601,7 @@ Public Class MainFrame
 
         Dim strReaders As StreamReader = File.OpenText(Application.StartupPath & "/ScanCropPath.txt")
         DetectImageNew.ModSC.g_strScanCropPath = Split(strReaders.ReadToEnd.ToString.Trim, "~")
+        strReaders.Close()
 
         Dim ArrUploadThreshold As String() = Split(g_strScanCropPath(1), ":")
 
@@ -642,12 +654,14 @@ Public Class MainFrame
         ' UCase(CStr(Boolean)) gives "TRUE" or "FALSE", which If turns back into a Boolean. The
         ' test is just whether the name contains "Photo", case-sensitive. Names from
         ' cropSaveBtn_Click end in "_Photo.Jpg" or "_Sig.Jpg".
+        ' The trailer goes to a .tmp file first: a .JPG name would be the save path itself where
+        ' letter case is ignored, and the copy below onto itself would throw.
         If UCase(CStr(FNm.Contains("Photo"))) Then
-            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Photo.JPG"
+            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Photo.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
 
         ElseIf UCase(CStr(FNm.Contains("Sig"))) Then
-            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Sig.JPG"
+            Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Sig.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
         End If
         ' "1.6" matches the version in the window title, and ModifyHexString's offsets assume it
@@ -667,7 +681,7 @@ Public Class MainFrame
         Dim _Buffer As Byte() = Nothing
 
         If String.IsNullOrEmpty(ImageFilePath) = True Then
-            Throw New ArgumentNullException("Image File Name Cannot be Null or Empty", "ImageFilePath")
+            Throw New ArgumentNullException("ImageFilePath", "Image File Name Cannot be Null or Empty")
         End If
 
         Try
@@ -783,6 +797,13 @@ Public Class MainFrame
     Private Sub btnExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExit.Click
         ShowTaskBar()
         Close()
+    End Sub
+
+    ''' <summary>
+    ''' However the window is closed, the taskbar hidden in the constructor comes back.
+    ''' </summary>
+    Private Sub MainFrame_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        ShowTaskBar()
     End Sub
 
     Private Sub MainFrame_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
@@ -914,13 +935,14 @@ Public Class MainFrame
         End Try
     End Function
 
+    ' Window handles are pointer-sized and the other parameters 32-bit, in 32- and 64-bit processes.
     Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" ( _
         ByVal lpClassName As String, ByVal lpWindowName As String _
-        ) As Long
+        ) As IntPtr
 
     Private Declare Function SetWindowPos Lib "user32" ( _
-    ByVal hwnd As Long, ByVal hWndInsertAfter As Long, ByVal x As Long, ByVal y As Long, _
-    ByVal cx As Long, ByVal cy As Long, ByVal wFlags As Long) As Long
+    ByVal hwnd As IntPtr, ByVal hWndInsertAfter As IntPtr, ByVal x As Integer, ByVal y As Integer, _
+    ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags As Integer) As Integer
 
 
     Const SWP_SHOWWINDOW = &H40
