@@ -94,6 +94,8 @@ Partial Public Class transpPrivewForm
         ' The chosen path is recorded before validation, so it also holds files that are then
         ' rejected.
         g_MarkImageforRejection = openDlg.FileName
+        ' The form of an earlier Bulk Crop pass is not the one that Save moves or a wrong Ack No deletes.
+        strSourceFileNM = Nothing
         crobPictureBox.Image = Nothing
         PreviewPhotoPictureBox.Image = Nothing
         Try

@@ -348,6 +348,23 @@ Public Class CropModuleTests
     End Sub
 
     <Test>
+    Public Sub SavingABrowsedFileLeavesTheFormOfAnEarlierBulkCrop()
+        Dim pending As String = Jpeg(Path.Combine(base, "PANFORMS"), "222222222222222.jpg", 40, 30, 200)
+        Ctl(Of TextBox)("txtBatch").Text = "42"
+        Click(crop, "btnBulkCrop_Click")
+        Click(crop, "cropCancelBtn1_Click")
+        Browse(Jpeg(source, Ack & ".jpg", 700, 500, 200))
+        Click(crop, "btnCropPhoto_Click")
+        Drag("crobPictureBox", 100, 50, 250, 250)
+        Click(crop, "btnCropSign_Click")
+        Drag("crobPictureBox", 10, 300, 300, 380)
+        Answer(DialogResult.OK)
+        Click(crop, "cropSaveBtn_Click")
+        Assert.That(IO.File.Exists(Path.Combine(base, "000042", "000042_PHOTO", Ack & "_Photo.Jpg")))
+        Assert.That(IO.File.Exists(pending))
+    End Sub
+
+    <Test>
     Public Sub RejectMovesTheFormAwayAndGoesOn()
         Dim pdf As String = MakePdf(Path.Combine(source, "Form_" & Ack & ".pdf"), Jpeg(source, "a.jpg", 120, 90, 300), Jpeg(source, "b.jpg", 60, 50, 300))
         Browse(pdf)
