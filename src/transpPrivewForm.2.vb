@@ -451,7 +451,7 @@ one:
             files = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
             For j As Integer = 0 To files.Length - 1
                 ' Files are deleted permanently and do not go to the recycle bin.
-                If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(files(j)), "_"), txtAckNo.Text) >= 0 Then
+                If IsPageOfForm(files(j), txtAckNo.Text) Then
                     FileIO.FileSystem.DeleteFile(files(j), Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
                 End If
             Next

@@ -176,7 +176,7 @@ Partial Public Class transpPrivewForm
                 ' "12345_1.Jpg". The loop variable is the Short field i.
                 matchedFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
                 For i = 0 To matchedFiles.Length - 1
-                    If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(matchedFiles(i)), "_"), txtAckNo.Text) >= 0 Then
+                    If IsPageOfForm(matchedFiles(i), txtAckNo.Text) Then
                         FileIO.FileSystem.DeleteFile(matchedFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     End If
                 Next

@@ -72,7 +72,7 @@ Partial Public Class transpPrivewForm
 
                 Dim i As Integer
                 For i = 0 To strDirListGlobal.Length - 1
-                    If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strDirListGlobal(i)), "_"), strFilewithoutExtn) >= 0 Then
+                    If IsPageOfForm(strDirListGlobal(i), strFilewithoutExtn) Then
                         FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                     End If
                 Next
@@ -133,7 +133,7 @@ Partial Public Class transpPrivewForm
 
                     Dim i As Integer
                     For i = 0 To strDirListGlobal.Length - 1
-                        If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strDirListGlobal(i)), "_"), strFilewithoutExtn) >= 0 Then
+                        If IsPageOfForm(strDirListGlobal(i), strFilewithoutExtn) Then
                             FileIO.FileSystem.DeleteFile(strDirListGlobal(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                         End If
                     Next
@@ -237,6 +237,14 @@ Partial Public Class transpPrivewForm
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' True when the acknowledgement number is a whole "_" piece of the file's name, as in
+    ''' Form_&lt;ack&gt;_2.Jpg or &lt;ack&gt;_1.Jpg; an empty or partial number matches no form.
+    ''' </summary>
+    Private Function IsPageOfForm(ByVal strFile As String, ByVal strAckNo As String) As Boolean
+        Return Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strFile), "_"), strAckNo) >= 0
+    End Function
 
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
 

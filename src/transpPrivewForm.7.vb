@@ -337,7 +337,7 @@ Partial Public Class transpPrivewForm
                     strFiles = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & txtAckNo.Text & "*.Jpg")
 
                     For i As Integer = 0 To strFiles.Length - 1
-                        If Array.IndexOf(Split(Path.GetFileNameWithoutExtension(strFiles(i)), "_"), txtAckNo.Text) >= 0 Then
+                        If IsPageOfForm(strFiles(i), txtAckNo.Text) Then
                             FileIO.FileSystem.DeleteFile(strFiles(i), FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
                         End If
                     Next
