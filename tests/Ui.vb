@@ -65,6 +65,7 @@ Public Module Ui
             ' Mono's message box keeps its text in msgbox_text; a dialog nobody answers is cancelled.
             Dim text As Object = dialog.GetType().GetField("msgbox_text", AnyMember)?.GetValue(dialog)
             Shown.Add(dialog.Text & "|" & If(text, ""))
+            StopThumbnails(dialog)
             If Answers.Count > 0 Then
                 Answers.Dequeue()(dialog)
             Else
@@ -77,6 +78,23 @@ Public Module Ui
         Finally
             Answering = False
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Mono's file dialog makes thumbnails on a thread that waits for the dialog while it holds a lock,
+    ''' and closing the dialog takes that lock; so the thread is stopped and served before an answer.
+    ''' </summary>
+    Private Sub StopThumbnails(ByVal dialog As Form)
+        Dim view As Control = Descendants(dialog).FirstOrDefault(Function(c) c.GetType().Name = "MWFFileView")
+        Dim creator As Object = If(view Is Nothing, Nothing, Field(view, "thumbCreator"))
+        If creator Is Nothing Then Return
+        creator.GetType().GetField("stopped", AnyMember).SetValue(creator, True)
+        Dim busy As Object = Field(creator, "lockobject")
+        For i As Integer = 1 To 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+            If Threading.Monitor.TryEnter(busy) Then Threading.Monitor.Exit(busy) Else i = 1
+        Next
     End Sub
 
     Private Sub Press(ByVal dialog As Form, ByVal result As DialogResult)
