@@ -89,12 +89,19 @@ Public Module Ui
         Dim creator As Object = If(view Is Nothing, Nothing, Field(view, "thumbCreator"))
         If creator Is Nothing Then Return
         creator.GetType().GetField("stopped", AnyMember).SetValue(creator, True)
+        ' The lock must be seen free 20 times in a row, so a thumbnail it was about to take is served too.
         Dim busy As Object = Field(creator, "lockobject")
-        For i As Integer = 1 To 20
+        Dim freeRounds As Integer = 0
+        Do While freeRounds < 20
             Application.DoEvents()
             Threading.Thread.Sleep(5)
-            If Threading.Monitor.TryEnter(busy) Then Threading.Monitor.Exit(busy) Else i = 1
-        Next
+            If Threading.Monitor.TryEnter(busy) Then
+                Threading.Monitor.Exit(busy)
+                freeRounds += 1
+            Else
+                freeRounds = 0
+            End If
+        Loop
     End Sub
 
     Private Sub Press(ByVal dialog As Form, ByVal result As DialogResult)
