@@ -69,8 +69,6 @@ Public Class clsITextSharpConversion
 
         Next
 
-        Dim oObjInch39 As New Barcode39
-
     End Sub
 
     Public Sub ConvertImageToPdf(ByVal srcFilename As String, ByVal dstFilename As String)
@@ -105,7 +103,6 @@ Public Class clsITextSharpConversion
 
     Public Sub MultipleJPGtoPDFFile(ByVal strFilesNames() As String)
         Dim document1 As New Document(PageSize.LETTER, 10, 10, 42, 35)
-        Dim objFSO As Scripting.FileSystemObject
         ' Named by acknowledgement number. FileMode.Create overwrites an earlier form with the
         ' same number.
         Dim strOutputFilePath As String = ModSC.g_strScanCropPath(0) & "/ACCEPTED_FORMS/" & "Form_" & ModSC.g_ScannerAcknowlegementNo & ".pdf"
