@@ -36,7 +36,7 @@ Public Class clsITextSharpConversion
 
             ' The extension is removed in any case, so "Scan.Pdf" becomes "Scan_1.Pdf" and
             ' "Scan.pdf" becomes "Scan_1.pdf".
-            strOutputFilePath = filepath.Replace(System.IO.Path.GetFileName(filepath), Convert.ToString(System.IO.Path.GetFileNameWithoutExtension(filepath) + "_" + i.ToString) & strFileExtn)
+            strOutputFilePath = filepath.Replace(System.IO.Path.GetFileName(filepath), System.IO.Path.GetFileNameWithoutExtension(filepath) + "_" + i.ToString & strFileExtn)
 
             newreader.RemoveUnusedObjects()
 
@@ -314,7 +314,7 @@ Public Class clsITextSharpConversion
 
                             Finally
                                 ' Finally also runs on the early Return in the catch above.
-                                If (Not strMemoryStream Is Nothing) Then DirectCast(strMemoryStream, IDisposable).Dispose()
+                                If (Not strMemoryStream Is Nothing) Then strMemoryStream.Dispose()
                             End Try
 
                         End If

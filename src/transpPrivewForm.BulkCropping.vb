@@ -342,23 +342,22 @@ Partial Public Class transpPrivewForm
         For i = 1 To UBound(bytImageFileData)
             gSum = gSum + i * bytImageFileData(i)
         Next i
-        ' Contains is case-sensitive, and UCase acts on its True/False result, not on the name.
-        ' "photo" in lower case does not match.
+        ' Contains is case-sensitive: "photo" in lower case does not match.
         ' The rewrite goes to a .tmp file: a .JPG name would be the save path itself where letter
         ' case is ignored, and the copy below onto itself would throw.
-        If UCase(strFileNm.Contains("Photo")) Then
+        If strFileNm.Contains("Photo") Then
             Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Photo.tmp"
             ' The bytes are already in memory, so the source can go before the rewrite. If the
             ' rewrite then fails, the crop no longer exists on disk.
             FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
-        ElseIf UCase(strFileNm.Contains("Sig")) Then
+        ElseIf strFileNm.Contains("Sig") Then
             Formatfilenm = strDirectory + "/" + Format(txtAckNo.Text, "000000000000000") + "_Sig.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
         End If
 
         ConvertBytesToImageFile(bytImageFileData, Formatfilenm, gSum, "1.6", txtAckNo)
         ' Any name without "Photo" is copied to the signature path.
-        If UCase(strFileNm.Contains("Photo")) Then
+        If strFileNm.Contains("Photo") Then
             My.Computer.FileSystem.CopyFile(Formatfilenm, strSaveCroppedPhotoFileName, True)
         Else
             My.Computer.FileSystem.CopyFile(Formatfilenm, strSaveCroppedSignFileName, True)
@@ -432,11 +431,11 @@ Partial Public Class transpPrivewForm
             _FileStream.Dispose()
             ' If the preview box has no image, Dispose throws. The method then returns False even
             ' though the file was already written.
-            If UCase(FilePath.Contains("Photo")) Then
+            If FilePath.Contains("Photo") Then
                 PreviewPhotoPictureBox.Image.Dispose()
                 PreviewPhotoPictureBox.Image = Nothing
                 PreviewPhotoPictureBox.Refresh()
-            ElseIf UCase(FilePath.Contains("Sig")) Then
+            ElseIf FilePath.Contains("Sig") Then
                 PreviewSignPictureBox.Image.Dispose()
                 PreviewSignPictureBox.Image = Nothing
                 PreviewSignPictureBox.Refresh()

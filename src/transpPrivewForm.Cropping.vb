@@ -29,7 +29,7 @@ Partial Public Class transpPrivewForm
 
 
             re = New PictureBox
-            xRatio = Integer.Parse(resizingTrackBar.Value)
+            xRatio = resizingTrackBar.Value
 
 
             re.Image = cropBitmap

@@ -10,7 +10,7 @@ Partial Public Class transpPrivewForm
             ' Size is a multiplier, not a target: a 400x300 image at trackbar value 2 becomes
             ' 800x600. On any exception the function returns Nothing.
             Dim bm As New Bitmap(img, img.Width * size.Width, img.Height * size.Height)
-            Dim graphic1 As Graphics = Graphics.FromImage(DirectCast(bm, Image))
+            Dim graphic1 As Graphics = Graphics.FromImage(bm)
             graphic1.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
             graphic1.Dispose()
             Return bm
@@ -106,7 +106,7 @@ Partial Public Class transpPrivewForm
 
         ' The size is unchanged; the pixels are only redrawn and re-encoded at quality 80.
         Dim bmpDest As New Bitmap(SourceWidth, SourceHeight)
-        Dim grDest As Graphics = Graphics.FromImage(DirectCast(bmpDest, Image))
+        Dim grDest As Graphics = Graphics.FromImage(bmpDest)
         grDest.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         grDest.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         grDest.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality

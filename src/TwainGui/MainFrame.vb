@@ -335,7 +335,7 @@ Public Class MainFrame
             'create an Encoder object and and EncoderParameters object
             Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
             Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
-            Dim myEncoderParameter As New System.Drawing.Imaging.EncoderParameter(myEncoder, CType(60, Long))
+            Dim myEncoderParameter As New System.Drawing.Imaging.EncoderParameter(myEncoder, 60L)
             myEncoderParameters.Param(0) = myEncoderParameter
             bmpnew.SetResolution(g_XDPI, g_YDPI)
             bmpnew.Save(dest, jgpEncoder, myEncoderParameters)
@@ -651,16 +651,15 @@ Public Class MainFrame
             sum = sum + (i * ByteArray(i))
         Next i
 
-        ' UCase(CStr(Boolean)) gives "TRUE" or "FALSE", which If turns back into a Boolean. The
-        ' test is just whether the name contains "Photo", case-sensitive. Names from
+        ' The test is whether the name contains "Photo", case-sensitive. Names from
         ' cropSaveBtn_Click end in "_Photo.Jpg" or "_Sig.Jpg".
         ' The trailer goes to a .tmp file first: a .JPG name would be the save path itself where
         ' letter case is ignored, and the copy below onto itself would throw.
-        If UCase(CStr(FNm.Contains("Photo"))) Then
+        If FNm.Contains("Photo") Then
             Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Photo.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
 
-        ElseIf UCase(CStr(FNm.Contains("Sig"))) Then
+        ElseIf FNm.Contains("Sig") Then
             Formatfilenm = FPath & "/" & Format(txtAckNo.Text, "000000000000000") & "_Sig.tmp"
             FileIO.FileSystem.DeleteFile(strImageFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
         End If
@@ -669,7 +668,7 @@ Public Class MainFrame
         ConvertBytesToImageFile(ByteArray, Formatfilenm, CStr(sum), "1.6", txtAckNo)
 
         ' Any name without "Photo" is copied to the signature path.
-        If UCase(CStr(FNm.Contains("Photo"))) Then
+        If FNm.Contains("Photo") Then
             My.Computer.FileSystem.CopyFile(Formatfilenm, strSaveCroppedPhotoFileName, True)
         Else
             My.Computer.FileSystem.CopyFile(Formatfilenm, strSaveCroppedSignFileName, True)
@@ -746,12 +745,12 @@ Public Class MainFrame
             _FStream.Dispose()
 
             ' The file path decides which preview image is disposed once its file is written.
-            If UCase(CStr(FilePath.Contains("Photo"))) Then
+            If FilePath.Contains("Photo") Then
                 ScannerPreviewPhotoPictureBox.Image.Dispose()
                 ScannerPreviewPhotoPictureBox.Image = Nothing
                 ScannerPreviewPhotoPictureBox.Refresh()
 
-            ElseIf UCase(CStr(FilePath.Contains("Sig"))) Then
+            ElseIf FilePath.Contains("Sig") Then
                 ScannerPreviewSignPictureBox.Image.Dispose()
                 ScannerPreviewSignPictureBox.Image = Nothing
                 ScannerPreviewSignPictureBox.Refresh()
