@@ -15,7 +15,7 @@ Partial Public Class transpPrivewForm
 
 
         Dim objClsPDf As New clsITextSharpConversion
-        Dim cSubDirectory() As String
+        Dim arrImageDPI() As String
         Dim strDirectoryOnly, strFileExtension, strFilenameOnly, strConcatenatedImgPath As String
         Dim ArrArray() As String
         Dim strFullPath As String
@@ -72,10 +72,10 @@ Partial Public Class transpPrivewForm
         End If
 
 
-        ' g_strScanCropPath(1) must contain a colon, because cSubDirectory(1), the text after the
+        ' g_strScanCropPath(1) must contain a colon, because arrImageDPI(1), the text after the
         ' first colon, is passed to every CheckFileProperties call. For example, "DPI:300" yields
         ' "300".
-        cSubDirectory = Split(g_strScanCropPath(1), ":")
+        arrImageDPI = Split(g_strScanCropPath(1), ":")
 
         openDlg.Filter = "JPEG Files (*.jpg)|*.jpg|Portable Network Graphics (*.png)| *.png|Tif Files (*.Tif)|*.Tif|Pdf Files (*.pdf)|*.pdf"
         openDlg.InitialDirectory = g_strScanCropPath(0) & "/ACCEPTED_FORMS"
@@ -174,7 +174,7 @@ Partial Public Class transpPrivewForm
                 ' With wildcards on both sides, every .Jpg in PANFORMS whose name contains this
                 ' part counts as a page. The navigation buttons are not changed on this path.
                 str = System.IO.Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & arrFilename(0) & "*.Jpg")
-                Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, arrImageDPI(1), strFilename, arrFilename(0), intSucess)
                 lblPdfPageCounts.Text = str.Length
                 lblPdfPageCount.Text = 1
                 lblPdfPageCounts.Visible = True
@@ -207,7 +207,7 @@ Partial Public Class transpPrivewForm
                         lblOf.Visible = False
                     End If
 
-                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, arrImageDPI(1), strFilename, arrFilename(1), intSucess)
                 Else
                     Dim str As String()
                     str = Nothing
@@ -232,7 +232,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, arrImageDPI(1), strFilename, arrFilename(0), intSucess)
                 End If
             ElseIf arrFilename.Length = 3 Then
                 If UCase(Mid(strFilenameOnly, 1, 4)) = UCase("FORM") Then
@@ -259,7 +259,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(1), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, arrImageDPI(1), strFilename, arrFilename(1), intSucess)
                 Else
                     Dim str As String()
                     str = Nothing
@@ -284,7 +284,7 @@ Partial Public Class transpPrivewForm
                         lblPage.Visible = False
                         lblOf.Visible = False
                     End If
-                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, cSubDirectory(1), strFilename, arrFilename(0), intSucess)
+                    Call CheckFileProperties(strFullPath, strFileExtension, strFullPath_Converted, arrImageDPI(1), strFilename, arrFilename(0), intSucess)
                 End If
 
             End If
@@ -296,10 +296,10 @@ Partial Public Class transpPrivewForm
             ' JPEG and PNG files are passed on without conversion, always with ".jpg" as the
             ' extension. A two-part name is passed on only when it begins with FORM.
             If ArrArray.Length = 1 Then
-                Call CheckFileProperties(strFullPath, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(0), intSucess)
+                Call CheckFileProperties(strFullPath, ".jpg", strFullPath, arrImageDPI(1), strFilenameOnly, ArrArray(0), intSucess)
             ElseIf ArrArray.Length = 2 Then
                 If UCase(Mid(strFilenameOnly, 1, 4)) = UCase("FORM") Then
-                    Call CheckFileProperties(strFullPath, ".jpg", strFullPath, cSubDirectory(1), strFilenameOnly, ArrArray(1), intSucess)
+                    Call CheckFileProperties(strFullPath, ".jpg", strFullPath, arrImageDPI(1), strFilenameOnly, ArrArray(1), intSucess)
 
                 End If
             End If

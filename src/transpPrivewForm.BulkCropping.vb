@@ -11,16 +11,16 @@ Partial Public Class transpPrivewForm
     ''' </summary>
     Public Sub BulkCropping(ByVal strSourceFile As String, ByVal strFileName As String, ByRef intSucessFlag As Integer)
         Try
-            Dim strScanCropFolder() As String
+            Dim arrImageDPI() As String
             Dim objclsITextSharpConversion As New clsITextSharpConversion
             Dim strSourceFileNmDir, strFileExt As String
             Dim strPrefix() As String
             Dim aFilesPhotoWithoutAckNo() As String
             Dim strsourceFile1, strsourceFileNM1, strsourceFileWithouExt1, strsourceFileExt1 As String
             ' Element 1 is the text after the first colon, so g_strScanCropPath(1) must contain a
-            ' colon. Without one, strScanCropFolder(1) throws and the outer Catch ends the method
+            ' colon. Without one, arrImageDPI(1) throws and the outer Catch ends the method
             ' silently.
-            strScanCropFolder = Split(g_strScanCropPath(1), ":")
+            arrImageDPI = Split(g_strScanCropPath(1), ":")
             strSourceFileNmDir = Path.GetFileName(strSourceFile)
             strFileExt = Path.GetExtension(strSourceFile)
             strsourceFile1 = strSourceFile
@@ -107,14 +107,14 @@ Partial Public Class transpPrivewForm
                 If strPrefix.Length = 1 Then
                     ' With no underscore the whole name is the acknowledgement number. ".jpg" is
                     ' passed for PNG input as well.
-                    CheckFileProperties(strSourceFile, ".jpg", strFileName, strScanCropFolder(1), strSourceFileNmDir, strPrefix(0), intSucessFlag)
+                    CheckFileProperties(strSourceFile, ".jpg", strFileName, arrImageDPI(1), strSourceFileNmDir, strPrefix(0), intSucessFlag)
 
                 ElseIf strPrefix.Length = 2 Then
                     ' A two-part image name that does not start with FORM gets no
                     ' CheckFileProperties call, so intSucessFlag keeps whatever value it came in
                     ' with.
                     If UCase(Mid(strsourceFileWithouExt1, 1, 4)) = UCase("FORM") Then
-                        CheckFileProperties(strSourceFile, ".jpg", strFileName, strScanCropFolder(1), strSourceFileNmDir, strPrefix(1), intSucessFlag)
+                        CheckFileProperties(strSourceFile, ".jpg", strFileName, arrImageDPI(1), strSourceFileNmDir, strPrefix(1), intSucessFlag)
                     End If
                 End If
 
@@ -147,7 +147,7 @@ Partial Public Class transpPrivewForm
                         ' The wildcard matches the prefix anywhere in the name, so the count
                         ' includes every page image whose name contains this number.
                         aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", "*" & strPrefix(0) & "*.Jpg")
-                        CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
+                        CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, arrImageDPI(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
                         ' In this branch the page labels are shown, but the next and previous
                         ' buttons keep their current visibility.
                         lblPdfPageCounts.Text = aFilesPhotoWithoutAckNo.Length
@@ -185,7 +185,7 @@ Partial Public Class transpPrivewForm
                             End If
 
 
-                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
+                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, arrImageDPI(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
                         Else
                             aFilesPhotoWithoutAckNo = Nothing
                             aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", strPrefix(0) & "*.Jpg")
@@ -208,7 +208,7 @@ Partial Public Class transpPrivewForm
                                 lblPage.Visible = False
                                 lblOf.Visible = False
                             End If
-                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
+                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, arrImageDPI(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
                         End If
 
                     ElseIf strPrefix.Length = 3 Then
@@ -238,7 +238,7 @@ Partial Public Class transpPrivewForm
                                 lblOf.Visible = False
                             End If
 
-                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
+                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, arrImageDPI(1), strsourceFileWithouExt1, strPrefix(1), intSucessFlag)
                         Else
                             aFilesPhotoWithoutAckNo = Nothing
                             aFilesPhotoWithoutAckNo = Directory.GetFiles(g_strScanCropPath(0) & "/PANFORMS", strPrefix(0) & "*.Jpg")
@@ -261,7 +261,7 @@ Partial Public Class transpPrivewForm
                                 lblPage.Visible = False
                                 lblOf.Visible = False
                             End If
-                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, strScanCropFolder(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
+                            CheckFileProperties(strSourceFile, UCase(strFileExt), strsourceFile1, arrImageDPI(1), strsourceFileWithouExt1, strPrefix(0), intSucessFlag)
                         End If
 
                     End If

@@ -18,8 +18,8 @@ Partial Public Class transpPrivewForm
     ''' Runs the DPI check first, then the colour check, and accepts the file only if both pass.
     ''' intsucess is set to 0 when the file is rejected and to 1 once crobPictureBox holds an image.
     ''' </summary>
-    Public Sub CheckFileProperties(ByVal strSourceFile As String, ByVal strExtension As String, ByVal strTempFileName As String, ByVal strImageDPI As Integer, ByVal strGetFileName As String, ByVal strFilewithoutExtn As String, ByRef intsucess As Integer)
-        If Not CheckImageDPI(strTempFileName, strImageDPI, strExtension) Then
+    Public Sub CheckFileProperties(ByVal strSourceFile As String, ByVal strExtension As String, ByVal strTempFileName As String, ByVal intImageDPI As Integer, ByVal strGetFileName As String, ByVal strFilewithoutExtn As String, ByRef intsucess As Integer)
+        If Not CheckImageDPI(strTempFileName, intImageDPI, strExtension) Then
             Dim FsCheckImageResolutionNew As New System.IO.FileStream(strTempFileName, FileMode.Open, FileAccess.Read)
             Dim intImageResolution As Image
             intImageResolution = Image.FromStream(FsCheckImageResolutionNew)
@@ -33,15 +33,15 @@ Partial Public Class transpPrivewForm
             intImageYDPI = CInt(intImageResolution.VerticalResolution)
             If UCase(strExtension) = UCase(".JPG") Then
 
-                MessageBox.Show("This file is Rejected : " & strSourceFile & vbCrLf & vbCrLf & "DPI of Image is " & intImageXDPI & ". It should be in the range of 96 to " & strImageDPI, "Alert..Image DPI", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                MessageBox.Show("This file is Rejected : " & strSourceFile & vbCrLf & vbCrLf & "DPI of Image is " & intImageXDPI & ". It should be in the range of 96 to " & intImageDPI, "Alert..Image DPI", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 intImageResolution.Dispose()
             Else
                 intImageResolution.Dispose()
-                ' strImageDPI is passed ByVal, so this only raises the upper limit shown in the
+                ' intImageDPI is passed ByVal, so this only raises the upper limit shown in the
                 ' message. For example, a limit of 200 is shown as "198 to 202". The caller's
                 ' value does not change.
-                strImageDPI = strImageDPI + 2
-                MessageBox.Show("This file is Rejected : " & strSourceFile & vbCrLf & vbCrLf & "DPI of Image is " & intImageXDPI & ". It should be in the range of 198 to " & strImageDPI, "Alert..Image DPI", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                intImageDPI = intImageDPI + 2
+                MessageBox.Show("This file is Rejected : " & strSourceFile & vbCrLf & vbCrLf & "DPI of Image is " & intImageXDPI & ". It should be in the range of 198 to " & intImageDPI, "Alert..Image DPI", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             strFileGetName = strSourceFile
             strFileName = System.IO.Path.GetFileName(strFileGetName)

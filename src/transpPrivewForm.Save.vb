@@ -207,7 +207,7 @@ Partial Public Class transpPrivewForm
 
     End Sub
 
-    Private Sub txtBarCode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAckNo.KeyPress
+    Private Sub txtAckNo_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAckNo.KeyPress
 
         ' Only the digits 0-9 and backspace (code 8) reach the text box.
         If Asc(e.KeyChar) = 8 Then

@@ -592,7 +592,7 @@ Public Class MainFrame
 
     ''' <summary>
     ''' Loads ScanCropPath.txt split on "~". Field 0 is the base path, field 1 is split into
-    ''' ArrUploadThreshold, which is not read here, and field 2 holds the image size limit. The four
+    ''' arrImageDPI, which is not read here, and field 2 holds the image size limit. The four
     ''' working folders are created under the base path if absent, and the result is always True.
     ''' </summary>
     Public Function CheckFoldersExistance() As Boolean
@@ -603,7 +603,7 @@ Public Class MainFrame
         DetectImageNew.ModSC.g_strScanCropPath = Split(strReaders.ReadToEnd.ToString.Trim, "~")
         strReaders.Close()
 
-        Dim ArrUploadThreshold As String() = Split(g_strScanCropPath(1), ":")
+        Dim arrImageDPI As String() = Split(g_strScanCropPath(1), ":")
 
         'Code Created to create the REJECTED_FORMS if it does not exist
         ServerFileExist = My.Computer.FileSystem.DirectoryExists(DetectImageNew.ModSC.g_strScanCropPath(0) & "/REJECTED_FORMS")
