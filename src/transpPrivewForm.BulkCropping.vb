@@ -279,7 +279,7 @@ Partial Public Class transpPrivewForm
     ''' <summary>
     ''' Shows the acknowledgement check panel, where OK compares the scanned barcode with Ack No.
     ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnCheckAckNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCheckAckNo.Click
         pnlAckNo.Visible = True
         pnlAckNo.BringToFront()
         txtSBarCode.Focus()

@@ -11,7 +11,7 @@ Partial Class transpPrivewForm
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents Label6 As System.Windows.Forms.Label
     Friend WithEvents txtSBarCode As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnCheckAckNo As System.Windows.Forms.Button
     Friend WithEvents txtHex As System.Windows.Forms.TextBox
     Friend WithEvents btnNextPdf As System.Windows.Forms.Button
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
@@ -75,7 +75,7 @@ Partial Class transpPrivewForm
         Me.cropSaveBtn = New System.Windows.Forms.Button()
         Me.cropCancelBtn1 = New System.Windows.Forms.Button()
         Me.btnRejectFile = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnCheckAckNo = New System.Windows.Forms.Button()
         Me.btnExit = New System.Windows.Forms.Button()
         Me.btnPreviousPdf = New System.Windows.Forms.Button()
         Me.lblPage = New System.Windows.Forms.Label()
@@ -164,7 +164,7 @@ Partial Class transpPrivewForm
         Me.pnlForButtons.Controls.Add(Me.cropSaveBtn)
         Me.pnlForButtons.Controls.Add(Me.cropCancelBtn1)
         Me.pnlForButtons.Controls.Add(Me.btnRejectFile)
-        Me.pnlForButtons.Controls.Add(Me.Button1)
+        Me.pnlForButtons.Controls.Add(Me.btnCheckAckNo)
         Me.pnlForButtons.Controls.Add(Me.btnExit)
         Me.pnlForButtons.Controls.Add(Me.btnPreviousPdf)
         Me.pnlForButtons.Controls.Add(Me.lblPage)
@@ -324,16 +324,16 @@ Partial Class transpPrivewForm
         Me.btnRejectFile.Name = "btnRejectFile"
         Me.btnRejectFile.TabIndex = 10
         '
-        'Button1
+        'btnCheckAckNo
         '
-        Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Button1.Location = New System.Drawing.Point(217, 94)
-        Me.Button1.Size = New System.Drawing.Size(100, 30)
-        Me.Button1.Text = "&Check Ack No"
-        Me.ToolTip1.SetToolTip(Me.Button1, "Check Acknowledgement No " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Alt + C")
-        Me.Button1.UseVisualStyleBackColor = True
-        Me.Button1.Name = "Button1"
-        Me.Button1.TabIndex = 11
+        Me.btnCheckAckNo.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.btnCheckAckNo.Location = New System.Drawing.Point(217, 94)
+        Me.btnCheckAckNo.Size = New System.Drawing.Size(100, 30)
+        Me.btnCheckAckNo.Text = "&Check Ack No"
+        Me.ToolTip1.SetToolTip(Me.btnCheckAckNo, "Check Acknowledgement No " & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Alt + C")
+        Me.btnCheckAckNo.UseVisualStyleBackColor = True
+        Me.btnCheckAckNo.Name = "btnCheckAckNo"
+        Me.btnCheckAckNo.TabIndex = 11
         '
         'btnExit
         '

@@ -17,7 +17,7 @@ Public Class CropModuleTests
         base = NewBase()
         source = Path.Combine(base, "source")
         Directory.CreateDirectory(source)
-        Click(main, "MenuItem2_Click")
+        Click(main, "menuItemCropImage_Click")
         crop = DetectImageNew.My.MyProject.Forms.transpPrivewForm
         intNextPDFBtnPressed = 1
     End Sub
@@ -409,13 +409,13 @@ Public Class CropModuleTests
     <Test>
     Public Sub AckCheckUnlocksCroppingOnlyForTheSameNumber()
         Browse(Jpeg(Path.Combine(base, "PANFORMS"), Ack & ".jpg", 40, 30, 200))
-        Click(crop, "Button1_Click")
+        Click(crop, "btnCheckAckNo_Click")
         Assert.That(Ctl(Of Panel)("pnlAckNo").Visible, [Is].True)
         Ctl(Of TextBox)("txtSBarCode").Text = Ack
         Click(crop, "btnOK_Click")
         Assert.That(Ctl(Of PictureBox)("crobPictureBox").Enabled And Not Ctl(Of Panel)("pnlAckNo").Visible, [Is].True)
 
-        Click(crop, "Button1_Click")
+        Click(crop, "btnCheckAckNo_Click")
         Ctl(Of TextBox)("txtSBarCode").Text = "999999999999999"
         Answer(DialogResult.OK)
         Click(crop, "btnOK_Click")

@@ -9,9 +9,9 @@ Partial Class MainFrame
     Private WithEvents menuItemExit As System.Windows.Forms.MenuItem
     Private menuItemSepr As System.Windows.Forms.MenuItem
     Private mainFrameMenu As System.Windows.Forms.MainMenu
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents btnStartDetection As System.Windows.Forms.Button
+    Friend WithEvents menuMainCropImage As System.Windows.Forms.MenuItem
+    Friend WithEvents menuItemCropImage As System.Windows.Forms.MenuItem
     Friend WithEvents PnlMainFrame As System.Windows.Forms.Panel
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ScannerPreviewPhotoPictureBox As System.Windows.Forms.PictureBox
@@ -65,10 +65,10 @@ Partial Class MainFrame
         Me.menuItemSepr = New System.Windows.Forms.MenuItem()
         Me.menuItemExit = New System.Windows.Forms.MenuItem()
         Me.mainFrameMenu = New System.Windows.Forms.MainMenu(Me.components)
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem()
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem()
+        Me.menuMainCropImage = New System.Windows.Forms.MenuItem()
+        Me.menuItemCropImage = New System.Windows.Forms.MenuItem()
         Me.menuMainWindow = New System.Windows.Forms.MenuItem()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnStartDetection = New System.Windows.Forms.Button()
         Me.PnlMainFrame = New System.Windows.Forms.Panel()
         Me.grpCropMode = New System.Windows.Forms.GroupBox()
         Me.rbResizeCrop = New System.Windows.Forms.RadioButton()
@@ -136,19 +136,19 @@ Partial Class MainFrame
         '
         'mainFrameMenu
         '
-        Me.mainFrameMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuMainFile, Me.MenuItem1, Me.menuMainWindow})
+        Me.mainFrameMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuMainFile, Me.menuMainCropImage, Me.menuMainWindow})
         '
-        'MenuItem1
+        'menuMainCropImage
         '
-        Me.MenuItem1.Index = 1
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem2})
-        Me.MenuItem1.MergeType = System.Windows.Forms.MenuMerge.MergeItems
-        Me.MenuItem1.Text = "&Crop Image"
+        Me.menuMainCropImage.Index = 1
+        Me.menuMainCropImage.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.menuItemCropImage})
+        Me.menuMainCropImage.MergeType = System.Windows.Forms.MenuMerge.MergeItems
+        Me.menuMainCropImage.Text = "&Crop Image"
         '
-        'MenuItem2
+        'menuItemCropImage
         '
-        Me.MenuItem2.Index = 0
-        Me.MenuItem2.Text = "Crop Image"
+        Me.menuItemCropImage.Index = 0
+        Me.menuItemCropImage.Text = "Crop Image"
         '
         'menuMainWindow
         '
@@ -158,15 +158,15 @@ Partial Class MainFrame
         Me.menuMainWindow.Visible = False
 
         '
-        'Button1
+        'btnStartDetection
         '
-        Me.Button1.Location = New System.Drawing.Point(1236, 640)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(72, 32)
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "Button1"
-        Me.Button1.UseVisualStyleBackColor = True
-        Me.Button1.Visible = False
+        Me.btnStartDetection.Location = New System.Drawing.Point(1236, 640)
+        Me.btnStartDetection.Name = "btnStartDetection"
+        Me.btnStartDetection.Size = New System.Drawing.Size(72, 32)
+        Me.btnStartDetection.TabIndex = 1
+        Me.btnStartDetection.Text = "Button1"
+        Me.btnStartDetection.UseVisualStyleBackColor = True
+        Me.btnStartDetection.Visible = False
         '
         'PnlMainFrame
         '
@@ -479,7 +479,7 @@ Partial Class MainFrame
         Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.PnlSc)
         Me.Controls.Add(Me.PnlMainFrame)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnStartDetection)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.IsMdiContainer = True
         Me.KeyPreview = True

@@ -204,7 +204,7 @@ Public Class MainFrame
         Application.Run(frmMain)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnStartDetection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnStartDetection.Click
         StartDetection()
     End Sub
 
@@ -280,7 +280,7 @@ Public Class MainFrame
     End Function
 
   
-    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub menuItemCropImage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemCropImage.Click
         ' While FormVisibility is Back, Scan and Select Scanner show the exit-cropping message
         ' instead.
         DetectImageNew.ModSC.g_FormVisibility = ModSC.FormVisibility.Back
