@@ -21,22 +21,22 @@ Partial Public Class transpPrivewForm
     Public Sub CheckFileProperties(ByVal strSourceFile As String, ByVal strExtension As String, ByVal strTempFileName As String, ByVal intImageDPI As Integer, ByVal strGetFileName As String, ByVal strFilewithoutExtn As String, ByRef intsucess As Integer)
         If Not CheckImageDPI(strTempFileName, intImageDPI, strExtension) Then
             Dim FsCheckImageResolutionNew As New System.IO.FileStream(strTempFileName, FileMode.Open, FileAccess.Read)
-            Dim intImageResolution As Image
-            intImageResolution = Image.FromStream(FsCheckImageResolutionNew)
+            Dim imgRejected As Image
+            imgRejected = Image.FromStream(FsCheckImageResolutionNew)
             FsCheckImageResolutionNew.Close()
             Dim intImageXDPI As Integer
             Dim intImageYDPI As Integer
             Dim strFileName As String
             Dim strFileGetName As String
 
-            intImageXDPI = CInt(intImageResolution.HorizontalResolution)
-            intImageYDPI = CInt(intImageResolution.VerticalResolution)
+            intImageXDPI = CInt(imgRejected.HorizontalResolution)
+            intImageYDPI = CInt(imgRejected.VerticalResolution)
             If UCase(strExtension) = UCase(".JPG") Then
 
                 MessageBox.Show("This file is Rejected : " & strSourceFile & vbCrLf & vbCrLf & "DPI of Image is " & intImageXDPI & ". It should be in the range of 96 to " & intImageDPI, "Alert..Image DPI", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                intImageResolution.Dispose()
+                imgRejected.Dispose()
             Else
-                intImageResolution.Dispose()
+                imgRejected.Dispose()
                 ' intImageDPI is passed ByVal, so this only raises the upper limit shown in the
                 ' message. For example, a limit of 200 is shown as "198 to 202". The caller's
                 ' value does not change.
@@ -250,10 +250,9 @@ Partial Public Class transpPrivewForm
 
         Dim intYesNocancel As Integer
         intYesNocancel = MessageBox.Show("Do you with to Exit", "Alert.. Exit", MessageBoxButtons.OKCancel, MessageBoxIcon.Information)
-        ' With OKCancel, the OK button returns DialogResult.OK, which is 1. Cancel leaves the form
-        ' open.
-        If intYesNocancel = 1 Then
-            g_FormVisibility = 0
+        ' OK closes the crop module; Cancel leaves the form open.
+        If intYesNocancel = DialogResult.OK Then
+            g_FormVisibility = FormVisibility.Front
             ' The main panels are shown and focused before the form closes. The form stays an MDI
             ' child until then: under Mono, detaching a shown child ends the program's message loop.
             Me.SendToBack()

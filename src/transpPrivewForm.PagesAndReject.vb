@@ -79,7 +79,7 @@ Partial Public Class transpPrivewForm
     Public Sub ResizeImages(ByVal imgPath As String)
         Dim strDestDir As String = g_strScanCropPath(0)
         Dim strSrcFile As String = imgPath
-        Dim SourceFilename As Image = Image.FromFile(strSrcFile)
+        Dim imgSource As Image = Image.FromFile(strSrcFile)
         Dim DestFilename As String = System.IO.Path.GetFileName(imgPath)
         Dim jgpEncoders As Imaging.ImageCodecInfo()
         ' Get image encoders
@@ -101,8 +101,8 @@ Partial Public Class transpPrivewForm
         ' one.
         myEncoderParameters.Param(0) = myEncoderParameter
 
-        Dim SourceWidth As Integer = SourceFilename.Width
-        Dim SourceHeight As Integer = SourceFilename.Height
+        Dim SourceWidth As Integer = imgSource.Width
+        Dim SourceHeight As Integer = imgSource.Height
 
         ' The size is unchanged; the pixels are only redrawn and re-encoded at quality 80.
         Dim bmpDest As New Bitmap(SourceWidth, SourceHeight)
@@ -112,11 +112,11 @@ Partial Public Class transpPrivewForm
         grDest.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
         grDest.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
 
-        grDest.DrawImage(SourceFilename, 0, 0, SourceWidth, SourceHeight)
+        grDest.DrawImage(imgSource, 0, 0, SourceWidth, SourceHeight)
         grDest.Dispose()
         ' Image.FromFile keeps the source locked until it is disposed. Releasing it here, before
         ' the save, matters when the destination is the source file itself.
-        SourceFilename.Dispose()
+        imgSource.Dispose()
 
         'Save the destination File 
         bmpDest.Save(strDestDir & DestFilename, jgpEncoders(1), myEncoderParameters)
@@ -142,20 +142,21 @@ Partial Public Class transpPrivewForm
         ' Mid is 1-based. This keeps all but the last 78 characters (39 bytes) and appends one
         ' zero byte. A file under 39 bytes gives a negative length and throws here, before the Try
         ' and before the file is touched.
-        Dim Hexstr As String = Mid(s, 1, s.Length - 78)
-        Hexstr = Hexstr & "00"
+        Dim strHead As String = Mid(s, 1, s.Length - 78)
+        strHead = strHead & "00"
         ' Keeps the first 30 characters (15 bytes) of the last 76.
-        Dim Hexstr1 = Mid(s, s.Length - 75)
-        Hexstr1 = Mid(Hexstr1, 1, 30)
+        Dim strSum = Mid(s, s.Length - 75)
+        strSum = Mid(strSum, 1, 30)
         ' Starting at Length - 29 yields the last 30 characters (15 bytes).
-        Dim Hexstr2 As String = Mid(s, s.Length - 29)
-        ' Hexstr4 is the last 46 characters. Only its first 8 (4 bytes) are used, as Hexstr3.
-        Dim Hexstr4 As String = Mid(s, s.Length - 45)
-        Dim Hexstr3 As String = Mid(Hexstr4, 1, 8)
+        Dim strTail As String = Mid(s, s.Length - 29)
+        ' strVersionPart is the last 46 characters. Only its first 8 (4 bytes), the "l1.6" bytes,
+        ' are used, as strVersion.
+        Dim strVersionPart As String = Mid(s, s.Length - 45)
+        Dim strVersion As String = Mid(strVersionPart, 1, 8)
 
         ' Output size is the input size plus 4 bytes: (n - 39) + 1 + 4 + 15 + 4 + 4 + 15. A
         ' 1000-byte file becomes 1004 bytes.
-        Dim HexString As String = Hexstr & "08000F00" & Hexstr1 & Hexstr3 & "08000F00" & Hexstr2
+        Dim strNewHex As String = strHead & "08000F00" & strSum & strVersion & "08000F00" & strTail
 
         ' The file is removed before the new bytes are written. An error inside the Try below is
         ' swallowed and leaves no file at this path.
@@ -165,11 +166,11 @@ Partial Public Class transpPrivewForm
             FileIO.RecycleOption.DeletePermanently)
         End If
         Try
-            Dim HEX() As Byte = New Byte(HexString.Length \ 2 - 1) {}
+            Dim HEX() As Byte = New Byte(strNewHex.Length \ 2 - 1) {}
             For c As Integer = 0 To HEX.Length - 1
 
                 '' Extract the character pair (such as "20") and convert it to a byte
-                HEX(c) = Convert.ToByte(HexString.Substring(c * 2, 2).Trim, 16)
+                HEX(c) = Convert.ToByte(strNewHex.Substring(c * 2, 2).Trim, 16)
 
             Next
             Dim fs As New IO.FileStream(strFileName, IO.FileMode.Create)
@@ -297,12 +298,12 @@ Partial Public Class transpPrivewForm
             MessageBox.Show("There is No Image to Reject", "Alert..", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
 
-            Dim cancelDelete As Int32
-            cancelDelete = MessageBox.Show("Do you wish to Reject this Image", "Alert.. Reject Image", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+            Dim intYesNo As Int32
+            intYesNo = MessageBox.Show("Do you wish to Reject this Image", "Alert.. Reject Image", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
 
             ' DialogResult.Yes and MsgBoxResult.Yes share the value 6, so this matches the Yes
             ' button.
-            If cancelDelete = MsgBoxResult.Yes Then
+            If intYesNo = MsgBoxResult.Yes Then
 
 
                 btnNextPdf.Visible = False

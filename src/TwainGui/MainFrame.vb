@@ -224,14 +224,14 @@ Public Class MainFrame
 
         Dim event_info As ManagementBaseObject = e.NewEvent
         Dim targetInstance As ManagementBaseObject = event_info("TargetInstance")
-        Dim guideEvent As String = event_info.ClassPath.ClassName
-        If guideEvent = "__InstanceCreationEvent" Then
+        Dim strEventClass As String = event_info.ClassPath.ClassName
+        If strEventClass = "__InstanceCreationEvent" Then
             If targetInstance("InterfaceType") = "USB" Then
                 MsgBox(targetInstance("Caption") & " (Drive letter " & GetDriveLetterFromDisk(targetInstance("Name")) & ") has been plugged in")
             Else
                 MsgBox(targetInstance("InterfaceType"))
             End If
-        ElseIf guideEvent = "__InstanceDeletionEvent" Then
+        ElseIf strEventClass = "__InstanceDeletionEvent" Then
             If targetInstance("InterfaceType") = "USB" Then
                 MsgBox(targetInstance("Caption") & " has been unplugged")
                 ' Only a drive whose caption matches USBDriveName clears the stored name and
@@ -1000,8 +1000,8 @@ Public Class MainFrame
 
 
         Dim strHead As String
-        Dim str1 As String
-        Dim strSig As String
+        Dim strSumPart As String
+        Dim strSum As String
         Dim strTail As String
 
 
@@ -1010,19 +1010,19 @@ Public Class MainFrame
         strHead = Mid(HexValue, 1, Len(HexValue) - 78)
         strHead = strHead & "00"
         ' Starting 75 characters from the end skips the first length byte, so the first 30
-        ' characters of str1 are the 15 sum digits.
-        str1 = Mid(HexValue, Len(HexValue) - 75)
-        strSig = Mid(str1, 1, 30)
+        ' characters of strSumPart are the 15 sum digits.
+        strSumPart = Mid(HexValue, Len(HexValue) - 75)
+        strSum = Mid(strSumPart, 1, 30)
         ' The last 30 hex characters are the 15 acknowledgement digits.
         strTail = Mid(HexValue, Len(HexValue) - 29)
 
-        Dim strAwkPart As String
+        Dim strVersionPart As String
         ' The last 46 characters are 23 bytes: the last 4 chars of the sum string, the "11" string
         ' with its length byte, and the ack number with its length byte. The first 8 characters
         ' are therefore the "l1.6" bytes.
-        strAwkPart = Mid(HexValue, Len(HexValue) - 45)
-        Dim strAwk As String
-        strAwk = Mid(strAwkPart, 1, 8)
+        strVersionPart = Mid(HexValue, Len(HexValue) - 45)
+        Dim strVersion As String
+        strVersion = Mid(strVersionPart, 1, 8)
 
 
         Dim strNewHex As String
@@ -1030,7 +1030,7 @@ Public Class MainFrame
         ' again, then the ack digits. Every offset above holds only when the sum has exactly 15
         ' digits, the version has 3 characters and the ack number has 15; any other length shifts
         ' all fields.
-        strNewHex = strHead & "08000F00" & strSig & strAwk & "08000F00" & strTail
+        strNewHex = strHead & "08000F00" & strSum & strVersion & "08000F00" & strTail
 
         ' The file is deleted before the rebuild, so if the conversion below throws, the catch
         ' leaves no file at this path.
