@@ -24,17 +24,12 @@ Partial Public Class transpPrivewForm
 
 
             Dim xRatio As Integer
-            Dim re As PictureBox
             Dim grap As Graphics
 
 
-            re = New PictureBox
             xRatio = resizingTrackBar.Value
 
-
-            re.Image = cropBitmap
-
-            bm_source = New Bitmap(re.Image)
+            bm_source = New Bitmap(cropBitmap)
             ' The track bar value is an integer zoom factor: a 100 by 150 crop at value 3 gives a
             ' 300 by 450 preview.
             bm_dest = New Bitmap((bm_source.Width * xRatio), (bm_source.Height * xRatio))
@@ -216,9 +211,6 @@ Partial Public Class transpPrivewForm
             Dim eParams As Imaging.EncoderParameters
             Dim rect As Rectangle
             Dim i As Integer
-            Dim imgTEMP As Image
-
-            imgTEMP = src
 
             ' The source is stretched to exactly w by h; its aspect ratio is not kept.
             bmpOutput = New Bitmap(w, h)
@@ -228,7 +220,7 @@ Partial Public Class transpPrivewForm
             gfxOrg.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             gfxOrg.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
             gfxOrg.InterpolationMode = Drawing2D.InterpolationMode.High
-            gfxOrg.DrawImage(imgTEMP, rect, 0, 0, imgTEMP.Width, imgTEMP.Height, GraphicsUnit.Pixel)
+            gfxOrg.DrawImage(src, rect, 0, 0, src.Width, src.Height, GraphicsUnit.Pixel)
 
             ' Get the encoder.
             codecs = ImageCodecInfo.GetImageEncoders()
@@ -256,7 +248,7 @@ Partial Public Class transpPrivewForm
 
             bmpOutput.Dispose()
             ' The caller's image is disposed here and cannot be used after this call.
-            imgTEMP.Dispose()
+            src.Dispose()
             gfxOrg.Dispose()
             Return True
         Catch ex As Exception

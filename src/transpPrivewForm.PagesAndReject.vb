@@ -29,7 +29,6 @@ Partial Public Class transpPrivewForm
 
         ' A value of 0 would ask for a zero-width bitmap, which GDI+ rejects.
         If resizingTrackBar.Value > 0 Then
-            Dim pic As New PictureBox
             ' The source is always the unzoomed crobPictureBox image, whichever box is passed in:
             ' the box's Tag holds the last zoom, and any other image there is a newly loaded page.
             If crobPictureBox.Image IsNot crobPictureBox.Tag Then g_PictureBox1Image = crobPictureBox.Image

@@ -304,14 +304,13 @@ Public Class MainFrame
     Function SavePhoto(ByVal src As Image, ByVal dest As String, ByVal w As Integer, ByVal h As Integer) As Boolean
 
         Try
-            Dim bm As Image = src
             Dim bmpnew As New Bitmap(w, h)
             Dim targetRect As New Rectangle(0, 0, w, bmpnew.Height)
             Dim gr As Graphics = Graphics.FromImage(bmpnew)
             gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
             gr.CompositingQuality = Drawing2D.CompositingQuality.HighQuality
             gr.InterpolationMode = Drawing2D.InterpolationMode.High
-            gr.DrawImage(bm, targetRect, 0, 0, bm.Width, bm.Height, GraphicsUnit.Pixel)
+            gr.DrawImage(src, targetRect, 0, 0, src.Width, src.Height, GraphicsUnit.Pixel)
 
 
             'This Code Lowers the Quality of the Image from original to some specified quality
@@ -342,7 +341,7 @@ Public Class MainFrame
 
             gr.Dispose()
             bmpnew.Dispose()
-            bm.Dispose()
+            src.Dispose()
             Return True
 
         Catch ex As Exception
